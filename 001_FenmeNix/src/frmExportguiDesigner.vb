@@ -1,0 +1,3 @@
+Partial Class frmExportguiDesigner
+
+End Class

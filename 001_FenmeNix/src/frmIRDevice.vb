@@ -1,0 +1,3 @@
+Partial Class frmIRDevice
+
+End Class

@@ -1,0 +1,6 @@
+''' <summary>
+''' Progress window; its controls are all defined in the designer partial.
+''' </summary>
+Friend Class frmUploading
+
+End Class
