@@ -312,6 +312,4 @@ Partial Public Class frmMain
     Public Delegate Sub LogUpdateInvoker(msg As String)
     Public Delegate Sub OutgoingCFLinkDelegate(Address As String, msg As String)
     Public Delegate Sub StatusUpdateInvoker(status As Boolean)
-    Private Delegate Sub dlgFinishedLoading()
-    Private Delegate Sub dlgSetSelectedIndex(index As Integer)
 End Class

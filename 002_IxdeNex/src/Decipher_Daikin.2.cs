@@ -3,7 +3,7 @@ using System.Linq;
 
 namespace IxdeNex
 {
-    class Decipher_Daikin
+    partial class Decipher_Daikin
     {
         enum DAIKIN_MODE
         {
@@ -56,7 +56,7 @@ namespace IxdeNex
         /// Returns comma-separated fields chosen by header length: 112 chars is 28 pairs, 56 chars
         /// is 14 pairs; any other length gives an empty string.
         /// </summary>
-        public static String GetProtocol(IRFunction IRFunc)
+        public static String GetProtocolFields(IRFunction IRFunc)
         {
             string HeaderStr = IRFunc.IRData.Header;
             string RepeaterStr = IRFunc.IRData.Repeater;

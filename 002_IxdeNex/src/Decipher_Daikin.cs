@@ -6,7 +6,7 @@ namespace IxdeNex
     /// Decodes the Daikin air-conditioner format. The flow is the same as the Acson decoder, but
     /// the preamble and interflash timings written are the measured durations, not fixed values.
     /// </summary>
-    internal class Decipher_Daikin
+    internal partial class Decipher_Daikin
     {
         public const int LOGIC1_MARK = 400;
         public const int LOGIC1_SPACE = 1750;

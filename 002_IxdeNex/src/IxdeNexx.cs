@@ -522,13 +522,7 @@ namespace IxdeNex
     }
     #endregion
 
-    #region IRPattern, IRData
-    public class IRPattern
-    {
-        public int Cnt = 0;
-        public string IR_STR = "";
-    }
-
+    #region IRData
     public class IRData
     {
         public string Header = "";

@@ -1,0 +1,10 @@
+using Xunit;
+
+namespace IxdeNex.Tests
+{
+    public class IRAnalyzerTests
+    {
+        [Fact]
+        public void Placeholder() { }
+    }
+}
