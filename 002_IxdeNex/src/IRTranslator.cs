@@ -65,7 +65,7 @@ namespace IxdeNex
             {
                 // Each entry is 4 hex digits plus a space; counts are converted to Pronto
                 // carrier-cycle units, ticks times 25 times MHz.
-                ProntoRAWIR += ((UInt32)((double)IRBurst.duration * 25 * FreqHZ)).ToString("X").PadLeft(4, '0').PadRight(5, ' ');
+                ProntoRAWIR += ((UInt32)Math.Round((double)IRBurst.duration * 25 * FreqHZ)).ToString("X").PadLeft(4, '0').PadRight(5, ' ');
             }
 
             return ProntoRAWIR;
@@ -235,10 +235,10 @@ namespace IxdeNex
                 Int32 count_orig;
                 count_orig = Int32.Parse(ProntoRAW.Substring(PortionStartPosition + (HeaderIdx * 2 + 1) * 5, 4), System.Globalization.NumberStyles.HexNumber);
 
-                // The inverse of BurstList_To_RAW; float truncation can lose a tick on a round
-                // trip.
-                count = (int)((float)(status) * (wFrqDivFloat) / (float)25);
-                count_orig = (int)((float)(count_orig) * (wFrqDivFloat) / (float)25);
+                // The inverse of BurstList_To_RAW; both round to the nearest unit, so a Pronto code
+                // reads back unchanged for divisors of 0x68 and up (carriers up to about 40 kHz).
+                count = (int)Math.Round((float)(status) * (wFrqDivFloat) / (float)25);
+                count_orig = (int)Math.Round((float)(count_orig) * (wFrqDivFloat) / (float)25);
 
                 int count_Int, Count_Residue;
                 //Spilt the burst into multiples of 255 according to spec
@@ -282,8 +282,8 @@ namespace IxdeNex
                 Int32 count_orig;
                 count_orig = Int32.Parse(ProntoRAW.Substring(RepeaterStartPosition + (RepeaterIdx * 2 + 1) * 5, 4), System.Globalization.NumberStyles.HexNumber);
 
-                count = (int)((float)(status) * (wFrqDivFloat) / (float)25);
-                count_orig = (int)((float)(count_orig) * (wFrqDivFloat) / (float)25);
+                count = (int)Math.Round((float)(status) * (wFrqDivFloat) / (float)25);
+                count_orig = (int)Math.Round((float)(count_orig) * (wFrqDivFloat) / (float)25);
 
                 //spilt the burst into multiples of 255 according to spec
                 int count_Int, Count_Residue;

@@ -317,9 +317,9 @@ namespace IxdeNex
             WELLERIOFile.LastModified = enc.GetString(WELLERIOEntry, 220, 10).TrimEnd((char)0xff);
             WELLERIOFile.DeviceFamily = enc.GetString(WELLERIOEntry, 230, 20).TrimEnd((char)0xff);
 
-            if (enc.GetString(WELLERIOEntry, 250, 6) == "{WELLERIO}")
+            if (enc.GetString(WELLERIOEntry, 250, 10) == "{WELLERIO}")
             {
-                Array.Clear(WELLERIOEntry, 0, 256);
+                Array.Clear(WELLERIOEntry, 0, 260);
                 while (true)
                 {
                     IRFunction func;
