@@ -56,7 +56,7 @@ Public Class AddFunctions
             Next
 
             'check to see if it already exists for the current remote
-            For Each function_in_list As IxdeNex.IRFunction In CommonCode.IRFunctions
+            For Each function_in_list As IxdeNex.IRFunction In frmMain.IRFile.IRFunctions
                 ' This check compares the full name and is case-sensitive.
                 If function_in_list.FunctionID = functionName Then
                     If Not autoAdd Then MsgBox("This function ID already exists for the current remote. Each function ID must be unique.")
