@@ -186,6 +186,8 @@ Partial Public Class frmMain
             flowPanel.Controls.Clear()
             ToolStrip1.Enabled = False
             ToolStrip3.Enabled = False
+        ElseIf gridFunctions.SelectedRows(0).Cells(6).Value Is Nothing Then
+            ' Mono raises this from Rows.Add before the new row's values are set.
         Else
             ToolStrip1.Enabled = True
             ToolStrip3.Enabled = True
