@@ -29,6 +29,8 @@ Public Class SerialComms
             SerialPort.Encoding = System.Text.Encoding.GetEncoding(1252)
             SerialPort.Handshake = System.IO.Ports.Handshake.XOnXOff
             SerialPort.Open()
+            ' Mono never raises DataReceived; there a thread polls the port and calls ReceiveData.
+            If Type.GetType("Mono.Runtime") IsNot Nothing Then Call New Threading.Thread(AddressOf PollReceive) With {.IsBackground = True}.Start(SerialPort)
             RaiseEvent ConnectionChanged(True)
             Return True
         Catch ex As Exception
@@ -78,6 +80,15 @@ Public Class SerialComms
             Else
                 Threading.Thread.Sleep(10)
             End If
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub PollReceive(port As IO.Ports.SerialPort)
+        Try
+            Do While port.IsOpen
+                If port.BytesToRead > 0 Then ReceiveData(port, Nothing) Else Threading.Thread.Sleep(10)
+            Loop
         Catch ex As Exception
         End Try
     End Sub
