@@ -1,4 +1,4 @@
-/* Stands in for the JALNEDOR IR Learner device: answers its serial protocol on a pty.
+/* Stands in for the IR Learner device: answers its serial protocol on a pty.
    Frames both ways: F2, ID byte, F3, command, F4, data, F5 F5.
    TIRLLIR -> RIRLLIR START, then SIGNAL; TIRLRIR -> RIRLLIR IRCODE:<capture>, then END;
    any other command (TIRLSND) -> its reply command (R + the rest) echoing the data.
