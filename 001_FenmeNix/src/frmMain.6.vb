@@ -130,7 +130,7 @@ Partial Public Class frmMain
     ''' Needs exactly two selected rows. The first selected row goes to the left side and the second
     ''' to the right.
     ''' </summary>
-    Private Sub mnuCompare_Click(sender As Object, e As EventArgs)
+    Private Sub mnuCompare_Click(sender As Object, e As EventArgs) Handles mnuCompare.Click
 
         If gridFunctions.SelectedRows.Count <> 2 Then
 

@@ -43,5 +43,104 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+        
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("True")>  _
+        Public Property SettingsUpdateRequired() As Boolean
+            Get
+                Return CType(Me("SettingsUpdateRequired"),Boolean)
+            End Get
+            Set
+                Me("SettingsUpdateRequired") = value
+            End Set
+        End Property
+        
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("Normal")>  _
+        Public Property WinState() As Global.System.Windows.Forms.FormWindowState
+            Get
+                Return CType(Me("WinState"),Global.System.Windows.Forms.FormWindowState)
+            End Get
+            Set
+                Me("WinState") = value
+            End Set
+        End Property
+        
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("0, 0")>  _
+        Public Property WinPos() As Global.System.Drawing.Point
+            Get
+                Return CType(Me("WinPos"),Global.System.Drawing.Point)
+            End Get
+            Set
+                Me("WinPos") = value
+            End Set
+        End Property
+        
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("0, 0")>  _
+        Public Property WinSize() As Global.System.Drawing.Size
+            Get
+                Return CType(Me("WinSize"),Global.System.Drawing.Size)
+            End Get
+            Set
+                Me("WinSize") = value
+            End Set
+        End Property
+        
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
+        Public Property DisableTooltips() As Boolean
+            Get
+                Return CType(Me("DisableTooltips"),Boolean)
+            End Get
+            Set
+                Me("DisableTooltips") = value
+            End Set
+        End Property
+        
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Public Property RecentFiles() As Global.System.Collections.Specialized.StringCollection
+            Get
+                Return CType(Me("RecentFiles"),Global.System.Collections.Specialized.StringCollection)
+            End Get
+            Set
+                Me("RecentFiles") = value
+            End Set
+        End Property
+        
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("")>  _
+        Public Property IRLearnerPort() As String
+            Get
+                Return CType(Me("IRLearnerPort"),String)
+            End Get
+            Set
+                Me("IRLearnerPort") = value
+            End Set
+        End Property
     End Class
+End Namespace
+
+Namespace My
+    
+    <Global.Microsoft.VisualBasic.HideModuleNameAttribute(),  _
+     Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+     Global.System.Runtime.CompilerServices.CompilerGeneratedAttribute()>  _
+    Friend Module MySettingsProperty
+        
+        <Global.System.ComponentModel.Design.HelpKeywordAttribute("My.Settings")>  _
+        Friend ReadOnly Property Settings() As Global.FenmeNix.My.MySettings
+            Get
+                Return Global.FenmeNix.My.MySettings.Default
+            End Get
+        End Property
+    End Module
 End Namespace
