@@ -157,7 +157,7 @@ Public Class CrestronIRFunctionCode
     Public Function GetDisplayFrequency() As Integer
         ' Converts back to a Pronto frequency word. Frequency 105 gives 4000000 \ 105 = 38095
         ' Hz and then word 109 (006d). A Frequency of 0 throws DivideByZeroException.
-        Return CInt(Int(Math.Round(1000000 / (4000000 \ Frequency * 0.241246))))
+        Return CInt(Int(Math.Round(1000000 / ((4000000 \ Frequency) * 0.241246))))
     End Function
 
     Public Function ExportProntoCode() As String

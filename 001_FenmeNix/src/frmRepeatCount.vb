@@ -1,6 +1,8 @@
 Public Class frmRepeatCount
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
+        ' IRFunction.MinRepeats refuses 0, so a count below 1 keeps the dialog open.
+        If Val(txtRepeats.Text) < 1 Then Return
         Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub
