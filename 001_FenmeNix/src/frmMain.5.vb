@@ -186,8 +186,9 @@ Partial Public Class frmMain
             flowPanel.Controls.Clear()
             ToolStrip1.Enabled = False
             ToolStrip3.Enabled = False
-        ElseIf gridFunctions.SelectedRows(0).Cells(6).Value Is Nothing Then
-            ' Mono raises this from Rows.Add before the new row's values are set.
+        ElseIf Disposing OrElse gridFunctions.SelectedRows(0).Cells(6).Value Is Nothing Then
+            ' Mono raises this from Rows.Add before the new row's values are set, and while the
+            ' window is being disposed.
         Else
             ToolStrip1.Enabled = True
             ToolStrip3.Enabled = True
