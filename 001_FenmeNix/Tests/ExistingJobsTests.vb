@@ -1,7 +1,5 @@
-Imports System.Collections.ObjectModel
 Imports System.IO
 Imports System.Linq
-Imports System.Reflection
 
 ''' <summary>
 ''' Jobs the first commit's code already did, each run through frmMain's own handlers on the window
@@ -13,37 +11,11 @@ Public Class ExistingJobsTests
     ' The header counts one once pair and one repeat pair.
     Private Const RAW As String = "0000 006D 0001 0001 0156 00AB 0015 0040"
 
-    Private Shared Function ShowMain(ParamArray functions() As IRFunction) As frmMain
-        ' Load opens each command-line argument as an IR file; the test host's own are not.
-        GetType(ApplicationServices.ConsoleApplicationBase).GetProperty("InternalCommandLine", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(Global.FenmeNix.My.MyProject.Application, New ReadOnlyCollection(Of String)({}))
-        ' Another test may have left the default instance unshown, with a file of its own.
-        Global.FenmeNix.My.MyProject.Forms.frmMain = Nothing
-        Dim frm = Global.FenmeNix.My.MyProject.Forms.frmMain
-        frm.IRFile.IRFunctions.AddRange(functions)
-        frm.Show()
-        Return frm
-    End Function
-
-    Private Shared Sub CloseMain(frm As frmMain)
-        ' An unsaved file would ask whether to save it first. Under Mono, disposing the grid with
-        ' rows selected runs gridFunctions_SelectionChanged on the half-disposed window.
-        frm.gridFunctions.ClearSelection()
-        frm.IRFile.Saved = True
-        frm.Close()
-    End Sub
-
     Private Shared Function Code(id As String, Optional raw As String = "", Optional minRepeats As Integer = 3) As IRFunction
         Dim f As New IRFunction With {.FunctionID = id, .MinRepeats = minRepeats}
         If raw <> "" Then Assert.True(f.Set_RAW(raw))
         Return f
     End Function
-
-    Private Shared Sub SelectOnly(frm As frmMain, ParamArray rows() As Integer)
-        frm.gridFunctions.ClearSelection()
-        For Each r In rows
-            frm.gridFunctions.Rows(r).Selected = True
-        Next
-    End Sub
 
     Private Shared Function Boxes(frm As frmMain) As String()
         Return frm.flowPanel.Controls.Cast(Of Control)().Select(Function(b) b.Text).ToArray()
