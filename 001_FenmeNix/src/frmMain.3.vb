@@ -16,6 +16,7 @@ Partial Public Class frmMain
         Dim currentDomain As AppDomain
         currentDomain = AppDomain.CurrentDomain
         AddHandler currentDomain.UnhandledException, AddressOf MYExceptionHandler
+        AddHandler Application.ThreadException, AddressOf MYThreadHandler
         ' Carries values over from an earlier install's settings once, then clears the flag so it
         ' does not run again.
         If My.Settings.SettingsUpdateRequired = True Then
