@@ -46,6 +46,18 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub FilledGridShowsTheSelectedRowsCodeInTheHexTab()
+        Dim power = Learnt("POWER", "01100020011000FF")
+        Dim frm = ShowMain(power, Learnt("MUTE", "0120004001200080"))
+        Dim hex = frm.txtHex.Text
+        Dim buttons = frm.ToolStrip1.Enabled
+        CloseMain(frm)
+
+        Assert.Equal(power.Get_RAW().Trim(), hex)
+        Assert.True(buttons)
+    End Sub
+
+    <Fact>
     Public Sub WaveformOfALearntFunctionHasAPointForEachLevelCountPair()
         Dim frm = ShowMain(Learnt("POWER", "01100020011000FF"))
         SelectOnly(frm, 0)

@@ -388,6 +388,9 @@ Partial Public Class frmMain
         For Each func As IRFunction In IRFile.IRFunctions
             UpdateFunctionItem(func)
         Next
+        ' Mono raises SelectionChanged for the first row before its values are set, so the views are
+        ' shown once the rows are filled.
+        gridFunctions_SelectionChanged(gridFunctions, EventArgs.Empty)
     End Sub
 
     Private Sub UpdateFunctionItem(ByVal aFunction As IRFunction, Optional ByVal itemIndex As Integer = -1)
