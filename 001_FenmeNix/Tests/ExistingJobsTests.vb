@@ -270,4 +270,28 @@ Public Class ExistingJobsTests
         Assert.EndsWith("*", title)
     End Sub
 
+    <Fact>
+    Public Sub DeleteKeyRemovesTheSelectedFunctionsFromTheFileOnlyAfterYes()
+        Dim a = Code("A", RAW), b = Code("B", RAW), c = Code("C", RAW)
+        Dim frm = ShowMain(a, b, c)
+        SelectOnly(frm, 0, 2)
+        ' The key as the grid receives it: its KeyDown event, then the grid's own handling.
+        Dim deleteKey As Action = Sub() GetType(DataGridView).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm.gridFunctions, {New KeyEventArgs(Keys.Delete)})
+        Answering(deleteKey, Press("No"))
+        Application.DoEvents()
+        Dim rowsAfterNo = frm.gridFunctions.Rows.Count
+        Dim savedAfterNo = frm.IRFile.Saved
+        Answering(deleteKey, Press("Yes"))
+        Dim left = frm.IRFile.IRFunctions.ToArray()
+        Dim rows = frm.gridFunctions.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(6).Value).ToArray()
+        Dim saved = frm.IRFile.Saved
+        CloseMain(frm)
+
+        Assert.Equal(3, rowsAfterNo)
+        Assert.True(savedAfterNo)
+        Assert.Equal({b}, left)
+        Assert.Equal({b}, rows)
+        Assert.False(saved)
+    End Sub
+
 End Class

@@ -453,6 +453,21 @@ Partial Public Class frmMain
                 ' Marking the key handled keeps the grid from deleting the rows when the user
                 ' declines.
                 e.Handled = True
+            ElseIf Type.GetType("Mono.Runtime") IsNot Nothing Then
+                ' Mono's grid raises no UserDeletedRow and, with several rows selected, removes the
+                ' wrong ones, so the rows and their functions are removed here instead.
+                For Each irToDelete As DataGridViewRow In gridFunctions.SelectedRows
+                    IRFile.IRFunctions.Remove(irToDelete.Cells(6).Value)
+                    gridFunctions.Rows.RemoveAt(irToDelete.Index)
+                Next
+                IRFile.Saved = False
+                e.Handled = True
+            End If
+            If e.Handled Then
+                ' Mono's grid deletes the selected rows whatever Handled says, so deleting is off
+                ' until the key has been processed.
+                gridFunctions.AllowUserToDeleteRows = False
+                BeginInvoke(New MethodInvoker(Sub() gridFunctions.AllowUserToDeleteRows = True))
             End If
         End If
     End Sub
