@@ -1180,7 +1180,6 @@ Partial Class frmMain
         Me.Controls.Add(Me.statusBarIR)
         Me.MainMenuStrip = Me.MenuStrip1
         Me.Name = "frmMain"
-        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "CF IR Learner"
         Me.MenuStrip1.ResumeLayout(False)
         Me.MenuStrip1.PerformLayout()
