@@ -22,37 +22,6 @@ Public Class ExistingJobsTests
     End Function
 
     ''' <summary>
-    ''' Runs a handler while a timer answers, in turn, each modal window it opens (under Mono message
-    ''' boxes and file dialogs are forms too). A window with no answer left, or still open after 20 s,
-    ''' is closed, so no test can hang on one. Returns how many windows opened.
-    ''' </summary>
-    Private Shared Function Answering(handler As Action, ParamArray answers() As Action(Of Form)) As Integer
-        Dim seen As New List(Of Form)
-        Dim deadline = DateTime.Now.AddSeconds(20)
-        Dim timer As New Timer With {.Interval = 100}
-        AddHandler timer.Tick, Sub()
-                                   Dim dlg = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Modal)
-                                   If dlg Is Nothing Then Return
-                                   If Not seen.Contains(dlg) Then
-                                       seen.Add(dlg)
-                                       If seen.Count <= answers.Length Then answers(seen.Count - 1).Invoke(dlg) : Return
-                                   End If
-                                   If seen.Count > answers.Length OrElse DateTime.Now > deadline Then dlg.Close()
-                               End Sub
-        timer.Start()
-        Try
-            handler()
-        Finally
-            timer.Dispose()
-        End Try
-        Return seen.Count
-    End Function
-
-    Private Shared Function Press(button As String) As Action(Of Form)
-        Return Sub(dlg) dlg.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = button).PerformClick()
-    End Function
-
-    ''' <summary>
     ''' Types the path into a file dialog's name box and confirms it.
     ''' </summary>
     Private Shared Function Choose(path As String) As Action(Of Form)
