@@ -53,7 +53,10 @@ namespace IxdeNex.Tests
         [Fact]
         public void CFIRX_ReadsBackEveryFileAndFunction()
         {
-            List<IRFile> files = new List<IRFile> { File("TV", Function("POWER", 350), Function("MODE", 1000)), File("FAN", Function("SPEED", 350)) };
+            // SWING's carrier divisor 0x7D is the byte value of the brace that closes a function.
+            IRFunction swing = Function("SWING", 350);
+            swing.wFrqDiv = 0x7D;
+            List<IRFile> files = new List<IRFile> { File("TV", Function("POWER", 350), Function("MODE", 1000)), File("FAN", Function("SPEED", 350), swing) };
 
             List<IRFile> back = CFIRXBuilder.fromBytes(AfterStart(CFIRXBuilder.getBytes(files)));
 
@@ -67,15 +70,18 @@ namespace IxdeNex.Tests
         }
 
         [Fact]
-        public void CFIRRLS_ReadsBackMacrosActionsAndRules()
+        public void CFIRRLS_ReadsBackMacrosActionsAndRulesAndWritesThemAgain()
         {
             IRRuleCollection rules = Rules();
 
             IRRuleCollection back = CFIRRLSBuilder.fromBytes(string.Concat(AfterStart(CFIRRLSBuilder.getBytes(rules))));
+            // A rule set read back is written again as it was.
+            IRRuleCollection again = CFIRRLSBuilder.fromBytes(string.Concat(AfterStart(CFIRRLSBuilder.getBytes(back))));
 
             Assert.Equal("WAKE", back.macros.Single().name);
             Assert.Equal(new[] { Cmd1 + "/500", Cmd2 + "/0" }, back.macros[0].actions.Select(a => a.command + "/" + a.delay));
             Assert.Equal(1, back.Direct_cmd_count);
+            Assert.Equal(1, again.Direct_cmd_count);
             Assert.Equal(rules.irrules.Select(r => string.Join("|", r.name, r.port, r.type, r.action_data, r.ircode_str)),
                          back.irrules.Select(r => string.Join("|", r.name, r.port, r.type, r.action_data, r.ircode_str)));
         }

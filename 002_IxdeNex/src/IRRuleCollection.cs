@@ -91,12 +91,13 @@ namespace IxdeNex
 
         /// <summary>
         /// Each distinct direct-command string is written once. Later rules with the same text
-        /// reuse the first address through macro_index_bank. direct_cmds_count grows on every call
-        /// and is never reset.
+        /// reuse the first address through macro_index_bank. direct_cmds_count counts the commands
+        /// written here, whatever a loaded image set it to.
         /// </summary>
         public byte[] ToDirectCmdsByte(uint start_address, out uint next_available_address)
         {
             uint address = 0;
+            this.direct_cmds_count = 0;
             ArrayList result = new ArrayList();
             for (int i = 0; i < this.irrules.Count; i++)
             {
