@@ -10,9 +10,13 @@ Public Class LearnerFixture
     Private ReadOnly standIn As Process
 
     Public Sub New()
+        Me.New("006D" & "0110" & "0020" & "0110" & "00FF00FF")
+    End Sub
+
+    Protected Sub New(capture As String)
         Dim root = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", ".."))
         Dim captureFile = Path.GetTempFileName()
-        File.WriteAllText(captureFile, "006D" & "0110" & "0020" & "0110" & "00FF00FF")
+        File.WriteAllText(captureFile, capture)
         standIn = Process.Start(New ProcessStartInfo("bash", "stubs/learner/start.sh " & captureFile) With {.WorkingDirectory = root, .UseShellExecute = False, .RedirectStandardOutput = True})
         ' The script prints its first line once the pty pair and the responder are up.
         standIn.StandardOutput.ReadLine()
@@ -26,10 +30,21 @@ Public Class LearnerFixture
     End Sub
 End Class
 
+''' <summary>
+''' The stand-in with an empty capture, which can't be analysed, so every learn fails.
+''' </summary>
+Public Class EmptyCaptureLearnerFixture
+    Inherits LearnerFixture
+
+    Public Sub New()
+        MyBase.New("")
+    End Sub
+End Class
+
 Public Class LearnerTests
     Implements IClassFixture(Of LearnerFixture)
 
-    Private Shared Sub WaitFor(done As Func(Of Boolean))
+    Friend Shared Sub WaitFor(done As Func(Of Boolean))
         Dim until = DateTime.Now.AddSeconds(20)
         While Not done() AndAlso DateTime.Now < until
             Application.DoEvents()
@@ -52,6 +67,25 @@ Public Class LearnerTests
     End Sub
 
     <Fact>
+    Public Sub StartAfterARefusedCloseAndStepsPastTheLastLearnsEveryFunction()
+        Dim power As New IRFunction With {.FunctionID = "POWER"}, mute As New IRFunction With {.FunctionID = "MUTE"}
+        Dim form As New frmLearnIR
+        form.LearnFunctions.AddRange({power, mute})
+        form.Show()
+        ' "Are you sure you want to finish learning?" No keeps the window.
+        Answering(Sub() form.Close(), Press("No"))
+        form.btnNext.PerformClick()
+        form.btnNext.PerformClick()
+        form.btnStart.PerformClick()
+        Dim shown = form.lblName.Text
+        WaitFor(Function() form.btnStart.Enabled)
+        form.Close()
+
+        Assert.Equal("POWER", shown)
+        Assert.Equal({"01100020011000FF", "01100020011000FF"}, {power.IRData.Header, mute.IRData.Header})
+    End Sub
+
+    <Fact>
     Public Sub SentFrameIsAnsweredThroughDataReceived()
         Dim reply As String = Nothing
         Dim handler As SerialComms.DataReceivedEventHandler = Sub(address, id, command, data) reply = String.Join("|", address, id, command, data)
@@ -60,5 +94,28 @@ Public Class LearnerTests
         WaitFor(Function() reply IsNot Nothing)
         RemoveHandler IRLearner.DataReceived, handler
         Assert.Equal("/dev/ttyUSB9|1|RIRLSND|P01:STR:0ABC", reply)
+    End Sub
+End Class
+
+Public Class LearningErrorTests
+    Implements IClassFixture(Of EmptyCaptureLearnerFixture)
+
+    <Fact>
+    Public Sub CancellingTheLastFunctionAfterAnErrorCompletesLearning()
+        Dim fn As New IRFunction With {.FunctionID = "POWER"}
+        Dim form As New frmLearnIR
+        form.LearnFunctions.Add(fn)
+        form.Show()
+        ' The error's Retry/Cancel, then "Learning Complete".
+        Dim dialogs = Answering(Sub()
+                                    form.btnStart.PerformClick()
+                                    LearnerTests.WaitFor(Function() form.btnStart.Enabled)
+                                End Sub, Press("Cancel"), Press("OK"))
+        Dim count = form.lblFunctionCount.Text
+        form.Close()
+
+        Assert.Equal(2, dialogs)
+        Assert.Equal("Function 1 of 1 - Complete!", count)
+        Assert.Equal("", fn.IRData.Header)
     End Sub
 End Class

@@ -9,8 +9,8 @@ Public Class frmLearnIR
     Public Delegate Sub UpdateMessagesInvoker(name As String, msg As String)
 
     ''' <summary>
-    ''' The handler added here is removed in FormClosing; both must stay paired or a closed form
-    ''' keeps receiving device events.
+    ''' The handler added here is removed in FormClosing unless the close is cancelled; both must
+    ''' stay paired or a closed form keeps receiving device events.
     ''' </summary>
     Private Sub frmLearnIR_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         'Connect Data Received Handler
@@ -65,8 +65,11 @@ Public Class frmLearnIR
                     Case "TIMEOUT"
                         If MsgBox("There was an error learning the IR function. You can either retry or cancel this function.", MsgBoxStyle.RetryCancel) = MsgBoxResult.Retry Then
                             CommonCode.IRLearner.SendMsg(CommonCode.BuildIRCommand("TIRLLIR", ""))
-                        Else
+                        ElseIf currentFunction < LearnFunctions.Count - 1 Then
                             DoNext()
+                        Else
+                            UpdateMessages("", "Learning Complete")
+                            UpdateProgress(LearnFunctions.Count, LearnFunctions.Count, "Function " & LearnFunctions.Count & " of " & LearnFunctions.Count & " - Complete!", True)
                         End If
                     Case "END" 'Learn Cycle Complete.. Next
                         If Not functionError Then
@@ -89,12 +92,12 @@ Public Class frmLearnIR
                             If MsgBox("There was an error learning the IR function. You can either retry or cancel this function.", MsgBoxStyle.RetryCancel) = MsgBoxResult.Retry Then
                                 CommonCode.IRLearner.SendMsg(CommonCode.BuildIRCommand("TIRLLIR", ""))
                             Else
-                                If currentFunction < LearnFunctions.Count Then
+                                If currentFunction < LearnFunctions.Count - 1 Then
                                     DoNext()
                                 Else
                                     MsgBox("Learning Complete")
                                     currentFunction += 1
-                                    UpdateProgress()
+                                    UpdateProgress(LearnFunctions.Count, currentFunction, "Function " & currentFunction & " of " & LearnFunctions.Count & " - Complete!", True)
                                 End If
                             End If
 
@@ -213,13 +216,16 @@ Public Class frmLearnIR
                 e.Cancel = True
             End If
         End If
-        RemoveHandler CommonCode.IRLearner.DataReceived, AddressOf Me.IR_DataReceived
+        If Not e.Cancel Then RemoveHandler CommonCode.IRLearner.DataReceived, AddressOf Me.IR_DataReceived
     End Sub
 
     Private Sub btnStart_Click(sender As System.Object, e As System.EventArgs) Handles btnStart.Click
         ' Start always restarts from the first function, and Finished becomes the Enter key target
         ' while learning.
         currentFunction = 0
+        btnPrev.Enabled = False
+        btnNext.Enabled = LearnFunctions.Count > 1
+        UpdateProgress()
         CommonCode.IRLearner.SendMsg(CommonCode.BuildIRCommand("TIRLLIR", ""))
         Me.AcceptButton = btnFinished
         btnStart.Enabled = False
