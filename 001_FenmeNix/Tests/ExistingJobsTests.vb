@@ -83,6 +83,20 @@ Public Class ExistingJobsTests
     End Sub
 
     <Fact>
+    Public Sub SaveAsCrestronClosesTheFileWhenAFunctionIsTooLarge()
+        ' 260 pairs make a section longer than the 255 bytes its length byte can count.
+        Dim frm = ShowMain(Code("LONG", "0000 006D 0104 0000" & String.Concat(Enumerable.Repeat(" 0015 0040", 260))))
+        frm.IRFile.DeviceID = "TV1"
+        Dim driverPath = TempFile("tv.ir")
+        ' The file dialog, the warning, then "open it now?", answered No.
+        Dim dialogs = Answering(Sub() frm.mnuSaveAsCrestron.PerformClick(), Choose(driverPath), Press("OK"), Press("No"))
+        CloseMain(frm)
+
+        Assert.Equal(3, dialogs)
+        Assert.NotEmpty(File.ReadAllBytes(driverPath))
+    End Sub
+
+    <Fact>
     Public Sub AttemptCleanShowsTheCodeCleanedWithItsPairCountsRewritten()
         ' Once pairs 4 to 6 repeat pairs 1 to 3, with 0016 and 0157 as jitter; the repeat pairs come
         ' out three times (MinRepeats).

@@ -271,9 +271,10 @@ Public Class CrestronIRDriver
                 length = CInt(length + (5 + c.GetTimingOptions.Count * 2 + c.OneTimeData.Count / 2 + c.RepeatData.Count / 2))
             Next
             ' The length must fit in one byte. On this path the header and the earlier
-            ' functions are already written and the stream is left open.
+            ' functions are already written, and the stream is closed.
             If length > 255 Then
                 MsgBox("The function '" & function_.Name & "' was too large for the Crestron IR format. Please relearn or attempt a cleanup under the 'Hex View Advanced' tab. If the function cannot be learnt in a shorter format, you must remove it before saving as Crestron format.")
+                stream.Close()
                 Return
             End If
             stream.WriteByte(CByte(length))

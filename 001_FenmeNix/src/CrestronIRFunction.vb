@@ -85,7 +85,7 @@ Public Class CrestronIRFunction
         code = code.Replace(ChrW(&HA), " ")
         code = code.Replace(ChrW(&HD), " ")
         code = code.Replace(ChrW(&H9), " ")
-        code = code.Replace("  ", " ")
+        code = String.Join(" ", code.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries))
         ' Each word is 4 hex digits plus a separator, except the last, so n words take 5n - 1
         ' characters. Example: "0000 006D" is 9 characters, and 9 + 1 divides by 5.
         If (code.Length + 1) Mod 5 <> 0 Then
@@ -121,7 +121,7 @@ Public Class CrestronIRFunction
         Dim secondOneOneTimeValue As String = ""
         Dim repeatValue As String = ""
         Dim secondOneRepeatValue As String = ""
-        If (NProntoCodeArray.Count > 4 AndAlso NProntoCodeArray(0) = 0) OrElse NProntoCodeArray(0) = &H100 Then
+        If NProntoCodeArray.Count > 4 AndAlso (NProntoCodeArray(0) = 0 OrElse NProntoCodeArray(0) = &H100) Then
             ' ProntoPronto / Learned Code
 
             ' Set the frequency and frequency code values.
@@ -220,7 +220,7 @@ Public Class CrestronIRFunction
         Codes.Add(code)
         If secondFrequencyCode = 2 Then
             Dim code2 As New CrestronIRFunctionCode
-            code2.Frequency = CInt(Int((4000000 \ secondFrequency) + 0.5))
+            code2.Frequency = CInt(Int((4000000 / secondFrequency) + 0.5))
             code2.SetOneTimeData(secondOneOneTimeValue)
             code2.SetRepeatData(secondOneRepeatValue)
             Codes.Add(code2)
@@ -232,8 +232,8 @@ Public Class CrestronIRFunction
         Return CInt(Int(Math.Round(1000000 / (prontoFrequency * 0.241246))))
     End Function
     Private Function ConvertFrequencyToCrestronFrequencyCode(prontoFrequency As Integer) As Integer
-        ' Integer division by the frequency in hertz, so 38029 gives 105. A frequency of 0
-        ' throws DivideByZeroException.
-        Return CInt(Int((4000000 \ prontoFrequency) + 0.5))
+        ' Rounds 4000000 over the frequency in hertz, so 38029 gives 105.18, which is 105. A
+        ' frequency of 0 throws OverflowException.
+        Return CInt(Int((4000000 / prontoFrequency) + 0.5))
     End Function
 End Class

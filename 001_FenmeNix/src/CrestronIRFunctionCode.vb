@@ -99,7 +99,7 @@ Public Class CrestronIRFunctionCode
 
     ''' <summary>
     ''' Empty or Nothing text gives an empty list. Otherwise the text is hex words separated by
-    ''' spaces, line feeds or tabs, and an odd word count throws. Convert.ToInt16 with base 16
+    ''' spaces, line breaks or tabs, and an odd word count throws. Convert.ToInt16 with base 16
     ''' reads 8000 to FFFF as negative values.
     ''' </summary>
     Private Sub SetData(value As String, ByRef data As List(Of Short))
@@ -109,6 +109,7 @@ Public Class CrestronIRFunctionCode
         End If
         Dim temp As String = value.Trim()
         temp = temp.Replace(ChrW(&HA), " ")
+        temp = temp.Replace(ChrW(&HD), " ")
         temp = temp.Replace(ChrW(&H9), " ")
         Do While temp.Contains("  ")
             temp = temp.Replace("  ", " ")
@@ -144,14 +145,13 @@ Public Class CrestronIRFunctionCode
         End If
     End Sub
     ''' <summary>
-    ''' Leaves Nothing rather than an empty list, while SaveDriver and ExportProntoCode need a
-    ''' list here.
+    ''' Leaves an empty list, as SaveDriver and ExportProntoCode need a list here.
     ''' </summary>
     Public Sub ClearOneTimeData()
-        OneTimeData = Nothing
+        OneTimeData = New List(Of Short)
     End Sub
     Public Sub ClearRepeatData()
-        RepeatData = Nothing
+        RepeatData = New List(Of Short)
     End Sub
 
     Public Function GetDisplayFrequency() As Integer
