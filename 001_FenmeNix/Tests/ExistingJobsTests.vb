@@ -111,6 +111,33 @@ Public Class ExistingJobsTests
     End Sub
 
     <Fact>
+    Public Sub AttemptCleanLeavesACodeWhoseFirstWordComesBackMidPair()
+        ' 0156 comes back as the second word of the second once pair.
+        Const midPair As String = "0000 006D 0002 0000 0156 00AB 0015 0156"
+        Dim frm = ShowMain(Code("MUTE", midPair))
+        SelectOnly(frm, 0)
+        Dim dialogs = Answering(Sub() frm.mnuAttemptClean.PerformClick())
+        Dim shown = Boxes(frm)
+        CloseMain(frm)
+
+        Assert.Equal(0, dialogs)
+        Assert.Equal(midPair.Split(" "c), shown)
+    End Sub
+
+    <Fact>
+    Public Sub PastingFewerThanTheFourHeaderWordsWarns()
+        Dim frm = ShowMain(Code("POWER", RAW))
+        SelectOnly(frm, 0)
+        Clipboard.SetText("0000 006D")
+        Dim dialogs = Answering(Sub() frm.btnPasteCCF.PerformClick(), Press("OK"))
+        Dim shown = Boxes(frm)
+        CloseMain(frm)
+
+        Assert.Equal(1, dialogs)
+        Assert.Equal({"0000", "006D"}, shown)
+    End Sub
+
+    <Fact>
     Public Sub CleanupRefusesACodeLongerThanItsHeader()
         Dim frm = ShowMain(Code("POWER", RAW))
         SelectOnly(frm, 0)
@@ -166,6 +193,20 @@ Public Class ExistingJobsTests
 
         Assert.Equal(4, dialogs)
         Assert.Equal(before, functions.Select(Function(f) f.Get_STR()))
+    End Sub
+
+    <Fact>
+    Public Sub NewKeepsTheFileWhenItsSaveIsCancelled()
+        Dim power = Code("POWER", RAW)
+        Dim frm = ShowMain(power)
+        frm.IRFile.Saved = False
+        ' Save it first? Yes; then Cancel where the save asks for the Device ID the file lacks.
+        Dim dialogs = Answering(Sub() frm.mnuNew.PerformClick(), Press("Yes"), Press("Cancel"))
+        Dim kept = frm.IRFile.IRFunctions.ToArray()
+        CloseMain(frm)
+
+        Assert.Equal(2, dialogs)
+        Assert.Equal({power}, kept)
     End Sub
 
     <Fact>

@@ -32,14 +32,20 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
-    Public Sub RawCodeInAdvancedHexGivesByteBoxesWithTheHeaderMarked()
+    Public Sub RawCodeInAdvancedHexGivesByteBoxesWithTheHeaderMarkedAndEachErasable()
         Dim power = Learnt("POWER", "01100020011000FF")
         Dim frm = ShowMain(power)
         SelectOnly(frm, 0)
         Dim boxes = frm.flowPanel.Controls.Cast(Of ByteBox)().ToArray()
+        Dim texts = boxes.Select(Function(b) b.Text).ToArray()
+        Dim tip = boxes(4).tipText
+        ' Erased with backspace, the box keeps its last tip.
+        boxes(4).Text = ""
+        Dim erasedTip = boxes(4).tipText
         CloseMain(frm)
 
-        Assert.Equal(power.Get_RAW().Split(" "c), boxes.Select(Function(b) b.Text))
+        Assert.Equal(power.Get_RAW().Split(" "c), texts)
+        Assert.Equal(tip, erasedTip)
         ' Type, frequency and the two pair counts.
         Assert.Equal({Color.LightGreen, Color.LightGreen, Color.LightGreen, Color.LightGreen}, boxes.Take(4).Select(Function(b) b.BackColor))
         Assert.All(boxes.Skip(4), Sub(b) Assert.Equal(SystemColors.Control, b.BackColor))

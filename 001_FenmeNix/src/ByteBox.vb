@@ -34,6 +34,8 @@ Public Class ByteBox
     Public Sub UpdateTooltipText()
         'ByteTooltip Updater
         If Me.isCCF = False Then Exit Sub 'tip = nothing for custom ir
+        ' An erased box, or pasted text that isn't hex, keeps its last tip.
+        If Not IsHex(Me.Text) Then Exit Sub
         Dim ctype_s As String
         Select Case Me.Index ' index of 0 is ctype
             Case 0 'ctype - 2+2 bytes

@@ -113,9 +113,14 @@ Module CommonCode
                     Dim fByteMax As Integer = [cByte] + (([cByte] / 100) * 5)
                     ' Once at least two words are collected, meeting the first word again is taken
                     ' as the start of a repeat. The pair count becomes (ii - 4) / 2, so ii = 8
-                    ' gives "0002", and later words are dropped.
+                    ' gives "0002", and later words are dropped. As in the repeat part below, an
+                    ' odd offset returns without calling UpdateCCF.
                     If SeqIDFrequencies.Count >= 2 AndAlso fByte >= fByteMin AndAlso fByte <= fByteMax Then
-                        CCFArray(2) = Integer.Parse(((ii - 4) / 2).ToString()).ToString("X4")
+                        Try
+                            CCFArray(2) = Integer.Parse(((ii - 4) / 2).ToString()).ToString("X4")
+                        Catch ex As Exception
+                            Exit Sub
+                        End Try
                         Exit For
                     End If
                     Dim bAdd As Boolean = False

@@ -52,6 +52,7 @@ Partial Public Class frmMain
         Color.FromArgb(210, 227, 235), Color.FromArgb(178, 211, 230), Drawing2D.LinearGradientMode.Vertical)
 
         e.Graphics.FillRectangle(br, linear)
+        br.Dispose()
 
     End Sub
 

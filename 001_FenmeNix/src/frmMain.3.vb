@@ -70,6 +70,7 @@ Partial Public Class frmMain
 
                 line = sr.ReadLine()
             End While
+            sr.Close()
         End If
 
 
@@ -192,6 +193,7 @@ Partial Public Class frmMain
                 Return
             ElseIf response = vbYes Then
                 btnToolbarSave.PerformClick()
+                If Not IRFile.Saved Then Return
             End If
         End If
         ' The menu item's text is the file path.
@@ -270,6 +272,7 @@ Partial Public Class frmMain
                 Return
             ElseIf response = vbYes Then
                 btnToolbarSave.PerformClick()
+                If Not IRFile.Saved Then e.Cancel = True : Return
             End If
         End If
 
@@ -509,7 +512,7 @@ Partial Public Class frmMain
                 Dim minRepeatCtrl As Control = gridFunctions.EditingControl
                 ' Only a positive whole count is accepted. Anything else keeps the cell in edit
                 ' mode.
-                If IsNumeric(minRepeatCtrl.Text) AndAlso Integer.Parse(minRepeatCtrl.Text) > 0 Then
+                If Integer.TryParse(minRepeatCtrl.Text, Nothing) AndAlso Integer.Parse(minRepeatCtrl.Text) > 0 Then
                     gridFunctions.Rows(e.RowIndex).Cells(6).Value.MinRepeats = minRepeatCtrl.Text
                     ' Both arguments are Nothing here, so the selection handler must not use them.
                     gridFunctions_SelectionChanged(Nothing, Nothing)
@@ -532,6 +535,8 @@ Partial Public Class frmMain
 
 
     Private Sub gridFunctions_EditingControlShowing(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewEditingControlShowingEventArgs) Handles gridFunctions.EditingControlShowing
+        ' The grid reuses its editing control, so the handler from an earlier edit is taken off first.
+        RemoveHandler e.Control.KeyPress, AddressOf gridFunctions_CellKeyPress
         AddHandler e.Control.KeyPress, AddressOf gridFunctions_CellKeyPress
     End Sub
 

@@ -532,6 +532,7 @@ Partial Public Class frmMain
 
         ' **********************************
 
+        If CCF_Bytes.Length < 4 Then MsgBox("Byte length does not match CCF header. Invalid code.") : Exit Sub
         Dim HeaderLength As Integer = CLng("&H" & CCF_Bytes(2)) * 2 + 4
         Dim RepeatLength As Integer = CLng("&H" & CCF_Bytes(3)) * 2
 
@@ -557,6 +558,7 @@ Partial Public Class frmMain
             ElseIf (result = Windows.Forms.DialogResult.Yes) Then
 
                 btnToolbarSave.PerformClick()
+                If Not IRFile.Saved Then Exit Sub
             End If
         End If
 

@@ -72,6 +72,7 @@ Partial Public Class frmMain
             If theDialog = Windows.Forms.DialogResult.Cancel Then Exit Sub
             If theDialog = Windows.Forms.DialogResult.Yes Then
                 btnToolbarSave.PerformClick()
+                If Not IRFile.Saved Then Exit Sub
             End If
         End If
 
@@ -259,7 +260,7 @@ Partial Public Class frmMain
             Exit Sub
         End If
 
-        Using sr As New StreamReader(thisAsm.GetManifestResourceStream(asmName & ".UEI_Brand_List.txt"))
+        Using sr As New StreamReader(theStream)
             Dim inDB As Boolean = False
 
             ' A top-level header, with a one-character code in parentheses. Nothing is parsed
