@@ -381,7 +381,7 @@ End Function
         For i As Integer = 0 To msg.Length - 1
             ' "\x" followed by two hex digits becomes one byte. Any other character is
             ' ASCII-encoded, so non-ASCII characters become '?'.
-            If msg.Chars(i) = "\" And msg.Chars(i + 1) = "x" Then
+            If msg.Chars(i) = "\" AndAlso msg.Chars(i + 1) = "x" Then
                 Dim hex As String = msg.Chars(i + 2) & msg.Chars(i + 3)
                 Dim b As Byte = Byte.Parse(hex, Globalization.NumberStyles.HexNumber)
                 bytes.Add(b)

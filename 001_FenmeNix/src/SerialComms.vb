@@ -15,13 +15,18 @@ Public Class SerialComms
 
     Public Function Open(ByVal portName As String) As Boolean
         Try 'start send action processor
-            ' Every call to Open starts a further send thread.
-            SendProcessor = New Threading.Thread(AddressOf Send)
-            SendProcessor.IsBackground = True
-            SendProcessor.Start()
+            ' Only when none runs yet (the one Init started) or Shutdown stopped it, so one thread
+            ' takes from the queue.
+            If Not SendProcessor.IsAlive Then
+                SendProcessor = New Threading.Thread(AddressOf Send)
+                SendProcessor.IsBackground = True
+                SendProcessor.Start()
+            End If
         Catch ex As Exception
         End Try
         Try
+            ' Reopening, or switching ports, releases the port opened before.
+            If SerialPort.IsOpen Then SerialPort.Close()
             SerialPort = New System.IO.Ports.SerialPort(portName)
             SerialPort.BaudRate = 115200
             ' Code page 1252 maps bytes above 0x7F to single characters, so the regex can match
@@ -93,7 +98,7 @@ Public Class SerialComms
         End Try
     End Sub
 
-    Dim SendProcessor As New System.Threading.Thread(AddressOf Send)
+    Dim SendProcessor As New System.Threading.Thread(AddressOf Send) With {.IsBackground = True}
     Dim m_SendQueue As New ArrayList
 
     Public Sub Shutdown()
@@ -117,7 +122,7 @@ Public Class SerialComms
         For i As Integer = 0 To msg.Length - 1
             ' A "\xHH" escape must have two hex digits. For example, "A\x0D" becomes 0x41, 0x0D.
             ' Setting i = i + 3 plus the loop step skips all four characters.
-            If msg(i) = "\" And msg(i + 1) = "x" Then
+            If msg(i) = "\" AndAlso msg(i + 1) = "x" Then
                 Dim teststr As String = msg(i + 2) + msg(i + 3)
                 mylist.Add(Byte.Parse(teststr, Globalization.NumberStyles.HexNumber))
                 i = i + 3
@@ -131,9 +136,11 @@ Public Class SerialComms
         Dim b(mylist.Count - 1) As Byte
         mylist.CopyTo(b)
         ' Each message takes two queue entries, the text and then the bytes. Send removes them as
-        ' a pair.
-        m_SendQueue.Add(msg)
-        m_SendQueue.Add(b)
+        ' a pair, under the same lock.
+        SyncLock m_SendQueue
+            m_SendQueue.Add(msg)
+            m_SendQueue.Add(b)
+        End SyncLock
     End Sub
 
     Private Sub Send()
@@ -141,14 +148,17 @@ Public Class SerialComms
             Try
                 If m_SendQueue.Count > 0 Then
                     Dim strMsg As String = ""
+                    Dim btdata As Byte()
                     ' With only one entry queued, it is taken as the byte array and DataSent
                     ' reports empty text.
-                    If m_SendQueue.Count > 1 Then
-                        strMsg = m_SendQueue(0)
+                    SyncLock m_SendQueue
+                        If m_SendQueue.Count > 1 Then
+                            strMsg = m_SendQueue(0)
+                            m_SendQueue.RemoveAt(0)
+                        End If
+                        btdata = m_SendQueue(0)
                         m_SendQueue.RemoveAt(0)
-                    End If
-                    Dim btdata As Byte() = m_SendQueue(0)
-                    m_SendQueue.RemoveAt(0)
+                    End SyncLock
                     Try
                         SerialPort.Write(btdata, 0, btdata.Length)
                         RaiseEvent DataSent(SerialPort.PortName, strMsg)

@@ -100,9 +100,9 @@ Public Class UDPComms
                     Dim b As ArrayList = New ArrayList
                     ' Each "\xHH" becomes one byte and any other char one ASCII byte. Example:
                     ' "A\x0D" gives bytes 41 0D.
-                    For x As Integer = 0 To Data.Length - 3
+                    For x As Integer = 0 To Data.Length - 1
                         Dim strHex As String
-                        If Data.Chars(x) = "\" And Data.Chars(x + 1) = "x" Then
+                        If Data.Chars(x) = "\" AndAlso Data.Chars(x + 1) = "x" Then
                             strHex = Data.Chars(x + 2) & Data.Chars(x + 3)
                             b.Add(Byte.Parse(strHex, NumberStyles.HexNumber))
                             ' Together with the loop's own step of 1, this skips all four chars of
@@ -140,10 +140,13 @@ Public Class UDPComms
                     Continue Do
                 End If
 
-                Dim Sender As IPEndPoint = m_ReceiveQueue(1)
-                Dim Data() As Byte = m_ReceiveQueue(0)
-                m_ReceiveQueue.RemoveAt(0)
-                m_ReceiveQueue.RemoveAt(0)
+                Dim Sender As IPEndPoint, Data() As Byte
+                SyncLock m_ReceiveQueue
+                    Sender = m_ReceiveQueue(1)
+                    Data = m_ReceiveQueue(0)
+                    m_ReceiveQueue.RemoveAt(0)
+                    m_ReceiveQueue.RemoveAt(0)
+                End SyncLock
                 ' Replies whose second byte is 0xFF are dropped before any event, including
                 ' DataReceivedRaw.
                 If Data.Length > 1 AndAlso Data(1) <> &HFF Then
@@ -198,8 +201,10 @@ Public Class UDPComms
         Do While Not udp Is Nothing AndAlso Not udp.Client Is Nothing
             Try
                 Dim rec() As Byte = udp.Receive(Sender)
-                m_ReceiveQueue.Add(rec)
-                m_ReceiveQueue.Add(Sender)
+                SyncLock m_ReceiveQueue
+                    m_ReceiveQueue.Add(rec)
+                    m_ReceiveQueue.Add(Sender)
+                End SyncLock
             Catch ex As Exception
                 Thread.Sleep(10)
             End Try
@@ -208,13 +213,15 @@ Public Class UDPComms
 
     Public Sub Init()
         Try
-            ' Binds the local port to the same number used as the send destination.
-            udp = New UdpClient(Port)
+            ' Binds the local port to the same number used as the send destination, after address
+            ' reuse is set, which only a socket not yet bound takes.
+            udp = New UdpClient()
             If IsBroadcast Then
                 udp.EnableBroadcast = True
                 udp.Client.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.Broadcast, True)
             End If
             udp.Client.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReuseAddress, True)
+            udp.Client.Bind(New IPEndPoint(System.Net.IPAddress.Any, Port))
             ' Background threads do not keep the process alive on exit.
             udpReceiveParse = New Thread(AddressOf ParseReply)
             udpReceiveParse.IsBackground = True
