@@ -37,9 +37,9 @@ Module CommonCode
             If (i.Length < 3 * 1024 * 1024) Then
                 Append = True
             Else
-                ' The copy's name is built from day, month, year, hour and minute. True overwrites
-                ' an earlier copy with the same name.
-                IO.File.Copy(System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location) & "\log.txt", "log_" & Now.Day & "-" & Now.Month & "-" & Now.Year & "_" & Now.TimeOfDay.Hours & Now.TimeOfDay.Minutes & ".txt", True)
+                ' The copy, beside the log, is named from day, month, year and the two-digit hour
+                ' and minute. True overwrites an earlier copy with the same name.
+                IO.File.Copy(System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location) & "\log.txt", System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location) & "\log_" & Now.Day & "-" & Now.Month & "-" & Now.Year & "_" & Now.ToString("HHmm") & ".txt", True)
             End If
         End If
 

@@ -120,7 +120,7 @@ Public Class ConvertIR
         Dim arrTemp(), strTemp, strReturn As String
         Dim Speed, x, LenArray, FirstPair, FirstSequence, ConvFreq, KHzMHz As Integer
         Dim arrSections() As Char = {" "c}
-        arrTemp = strInput.Split(arrSections, 1024)
+        arrTemp = strInput.Split(arrSections, 1024, StringSplitOptions.RemoveEmptyEntries)
         LenArray = arrTemp.Length
         Speed = Val("&H" & arrTemp(1))
         ' This rounds to the nearest kHz. For example, word 0x6D = 109 gives 41450 \ 109 = 380,

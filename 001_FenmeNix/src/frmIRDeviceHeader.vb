@@ -30,6 +30,8 @@ Public Class frmIRDeviceHeader
                 ' The Bitmap keeps the file open while it lives. The same instance goes to
                 ' IRFile.Photo and picPhoto, so disposing either clears both.
                 theFile = New Bitmap(dlgOpenFile.FileName)
+                ' The photo replaced here is released, so its file isn't held open.
+                If frmMain.IRFile.Photo IsNot Nothing Then frmMain.IRFile.Photo.Dispose()
                 frmMain.IRFile.Photo = theFile
                 picPhoto.Image = theFile
                 picPhoto.Refresh()
