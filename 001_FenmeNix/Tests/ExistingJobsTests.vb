@@ -53,9 +53,11 @@ Public Class ExistingJobsTests
         Dim dialogs = Answering(Sub() frm.mnuImportCrestron.PerformClick(), Choose(driver))
         Dim imported = frm.IRFile.IRFunctions.Select(Function(f) f.FunctionID & " " & f.Get_RAW()).ToArray()
         Dim rows = frm.gridFunctions.Rows.Count
+        Dim saved = frm.IRFile.Saved
         CloseMain(frm)
 
         Assert.Equal(1, dialogs)
+        Assert.False(saved)
         ' Get_RAW gives the repeat pairs MinRepeats (3) times.
         Assert.Equal({"POWER 0000 006D 0001 0003 0156 00AB 0015 0015 0015 0015 0015 0015",
                       "POWER 0000 006D 0000 0003 0015 0040 0015 0040 0015 0040",
@@ -251,6 +253,34 @@ Public Class ExistingJobsTests
         Assert.Equal("The function ID already exists. Each function ID must be unique.", errorText)
         Assert.False(zero)
         Assert.Equal({"MUTE", "3"}, {mute.FunctionID, mute.MinRepeats.ToString()})
+    End Sub
+
+    <Fact>
+    Public Sub GridEditsAndEnterCCFMarkTheFileUnsaved()
+        Dim frm = ShowMain(Code("POWER", RAW), Code("MUTE", RAW))
+        Dim grid = frm.gridFunctions
+        ' Each change starts from a saved file.
+        Dim unsavedAfter = Function(change As Action) As Boolean
+                               frm.IRFile.Saved = True
+                               change()
+                               Return Not frm.IRFile.Saved
+                           End Function
+        Dim edit = Function(column As Integer, text As String) unsavedAfter(Sub()
+                                                                                grid.CurrentCell = grid(column, 1)
+                                                                                grid.BeginEdit(True)
+                                                                                grid.EditingControl.Text = text
+                                                                                grid.EndEdit()
+                                                                            End Sub)
+        Dim id = edit(1, "VOLUP")
+        Dim repeats = edit(2, "5")
+        Clipboard.SetText(RAW)
+        Dim entered = unsavedAfter(Sub()
+                                       SelectOnly(frm, 0)
+                                       frm.mnuEnterCCF.PerformClick()
+                                   End Sub)
+        CloseMain(frm)
+
+        Assert.Equal({True, True, True}, {id, repeats, entered})
     End Sub
 
     <Fact>

@@ -504,6 +504,7 @@ Partial Public Class frmMain
                 Else
                     ' set value to validate new cell value, and so that
                     ' when user presses enter, the new value is selected.
+                    If newFunction <> gridFunctions.Rows(e.RowIndex).Cells(6).Value.FunctionID Then IRFile.Saved = False
                     gridFunctions.Rows(e.RowIndex).Cells(6).Value.FunctionID = newFunction
                     newFunctionCtrl.Text = newFunction
 
@@ -513,6 +514,7 @@ Partial Public Class frmMain
                 ' Only a positive whole count is accepted. Anything else keeps the cell in edit
                 ' mode.
                 If Integer.TryParse(minRepeatCtrl.Text, Nothing) AndAlso Integer.Parse(minRepeatCtrl.Text) > 0 Then
+                    If Integer.Parse(minRepeatCtrl.Text) <> gridFunctions.Rows(e.RowIndex).Cells(6).Value.MinRepeats Then IRFile.Saved = False
                     gridFunctions.Rows(e.RowIndex).Cells(6).Value.MinRepeats = minRepeatCtrl.Text
                     ' Both arguments are Nothing here, so the selection handler must not use them.
                     gridFunctions_SelectionChanged(Nothing, Nothing)

@@ -461,6 +461,7 @@ Partial Public Class frmMain
 
             Try
                 If irFunc.Set_RAW(My.Computer.Clipboard.GetText) Then
+                    IRFile.Saved = False
                     UpdateFunctionList()
                     gridFunctions.ClearSelection()
                     gridFunctions.Rows(irFuncIndex).Selected = True

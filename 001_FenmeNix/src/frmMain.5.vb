@@ -580,6 +580,7 @@ Partial Public Class frmMain
         ' The function is added even without hex data. It then has no raw code.
         If theCmd.CommandHex IsNot Nothing Then f.Set_RAW(theCmd.CommandHex.Trim)
         IRFile.IRFunctions.Add(f)
+        IRFile.Saved = False
         Dim r As DataGridViewRow = AddSingleFunction(f)
         ' AddSingleFunction can return Nothing. The selection is only moved when a row was
         ' created.
@@ -600,6 +601,7 @@ Partial Public Class frmMain
                 f.FunctionID = GenerateAutoID(theCmd.CommandName, 0, 9, 0)
                 If theCmd.CommandHex IsNot Nothing Then f.Set_RAW(theCmd.CommandHex.Trim)
                 IRFile.IRFunctions.Add(f)
+                IRFile.Saved = False
                 theRow = AddSingleFunction(f)
             End If
         Next

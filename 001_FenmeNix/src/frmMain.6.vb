@@ -178,6 +178,7 @@ Partial Public Class frmMain
                             CommonCode.WriteToLog("Import Crestron Function Failed. CCF Code: " & str, True)
                         End If
                         Me.IRFile.IRFunctions.Add(newFunc)
+                        Me.IRFile.Saved = False
                     Next
 
                 Next
