@@ -119,3 +119,19 @@ Public Class LearningErrorTests
         Assert.Equal("", fn.IRData.Header)
     End Sub
 End Class
+
+Public Class LearnerPortTests
+
+    <Fact>
+    Public Sub FailedReconnectsStartNoFurtherSendThreads()
+        ' As the port watcher calls Open each second while the learner's port won't open.
+        IRLearner.Open("/dev/no-such-port")
+        Dim threads = Process.GetCurrentProcess().Threads.Count
+        For i = 1 To 10
+            IRLearner.Open("/dev/no-such-port")
+        Next
+        Threading.Thread.Sleep(200)
+
+        Assert.InRange(Process.GetCurrentProcess().Threads.Count, 0, threads + 5)
+    End Sub
+End Class
