@@ -324,12 +324,12 @@ namespace IxdeNex
                 {
                     IRFunction func;
                     int HeaderStartIdx = Helper.search_index(WELLERIOEntry, 0x7B);
+                    if (HeaderStartIdx == -1)
+                        break;
                     // The closing brace follows the 10-byte ID and the code, whose first two bytes
                     // count the rest of it, so a brace value inside the code is not taken for it.
-                    int HeaderEndIdx = HeaderStartIdx == -1 ? -1 : HeaderStartIdx + 1 + 10 + 2 + BitConverter.ToUInt16(WELLERIOEntry, HeaderStartIdx + 1 + 10);
-                    if (HeaderStartIdx == -1 || HeaderEndIdx == -1)
-                        break;
-                    if (HeaderEndIdx < HeaderStartIdx + 1 + 10 || HeaderEndIdx >= WELLERIOEntry.Length || WELLERIOEntry[HeaderEndIdx] != 0x7D)
+                    int HeaderEndIdx = HeaderStartIdx + 1 + 10 + 2 + BitConverter.ToUInt16(WELLERIOEntry, HeaderStartIdx + 1 + 10);
+                    if (HeaderEndIdx >= WELLERIOEntry.Length || WELLERIOEntry[HeaderEndIdx] != 0x7D)
                         throw new ArgumentException("Error: Checksum doesn't match. Corrupted CFIRX file!");
                     func = new IRFunction();
                     func.FunctionID = enc.GetString(WELLERIOEntry, HeaderStartIdx + 1, 10).TrimEnd((char)0xff);
