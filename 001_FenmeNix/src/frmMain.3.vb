@@ -513,8 +513,9 @@ Partial Public Class frmMain
                 Dim minRepeatCtrl As Control = gridFunctions.EditingControl
                 ' Only a positive whole count is accepted. Anything else keeps the cell in edit
                 ' mode.
-                If Integer.TryParse(minRepeatCtrl.Text, Nothing) AndAlso Integer.Parse(minRepeatCtrl.Text) > 0 Then
-                    If Integer.Parse(minRepeatCtrl.Text) <> gridFunctions.Rows(e.RowIndex).Cells(6).Value.MinRepeats Then IRFile.Saved = False
+                Dim minRepeats As Integer
+                If Integer.TryParse(minRepeatCtrl.Text, minRepeats) AndAlso minRepeats > 0 Then
+                    If minRepeats <> gridFunctions.Rows(e.RowIndex).Cells(6).Value.MinRepeats Then IRFile.Saved = False
                     gridFunctions.Rows(e.RowIndex).Cells(6).Value.MinRepeats = minRepeatCtrl.Text
                     ' Both arguments are Nothing here, so the selection handler must not use them.
                     gridFunctions_SelectionChanged(Nothing, Nothing)
