@@ -44,6 +44,16 @@ End Class
 Public Class LearnerTests
     Implements IClassFixture(Of LearnerFixture)
 
+    ''' <summary>
+    ''' The learn window as Learn Selected opens it, with the given functions.
+    ''' </summary>
+    Friend Shared Function ShowLearnWindow(ParamArray functions() As IRFunction) As frmLearnIR
+        Dim form As New frmLearnIR
+        form.LearnFunctions.AddRange(functions)
+        form.Show()
+        Return form
+    End Function
+
     Friend Shared Sub WaitFor(done As Func(Of Boolean))
         Dim until = DateTime.Now.AddSeconds(20)
         While Not done() AndAlso DateTime.Now < until
@@ -55,9 +65,7 @@ Public Class LearnerTests
     <Fact>
     Public Sub LearnFillsSelectedFunctionFromCapture()
         Dim fn As New IRFunction With {.FunctionID = "POWER"}
-        Dim form As New frmLearnIR
-        form.LearnFunctions.Add(fn)
-        form.Show()
+        Dim form = ShowLearnWindow(fn)
         form.btnStart.PerformClick()
         WaitFor(Function() form.btnStart.Enabled)
         form.Close()
@@ -69,9 +77,7 @@ Public Class LearnerTests
     <Fact>
     Public Sub StartAfterARefusedCloseAndStepsPastTheLastLearnsEveryFunction()
         Dim power As New IRFunction With {.FunctionID = "POWER"}, mute As New IRFunction With {.FunctionID = "MUTE"}
-        Dim form As New frmLearnIR
-        form.LearnFunctions.AddRange({power, mute})
-        form.Show()
+        Dim form = ShowLearnWindow(power, mute)
         ' "Are you sure you want to finish learning?" No keeps the window.
         Answering(Sub() form.Close(), Press("No"))
         form.btnNext.PerformClick()
@@ -103,9 +109,7 @@ Public Class LearningErrorTests
     <Fact>
     Public Sub CancellingTheLastFunctionAfterAnErrorCompletesLearning()
         Dim fn As New IRFunction With {.FunctionID = "POWER"}
-        Dim form As New frmLearnIR
-        form.LearnFunctions.Add(fn)
-        form.Show()
+        Dim form = LearnerTests.ShowLearnWindow(fn)
         ' The error's Retry/Cancel, then "Learning Complete".
         Dim dialogs = Answering(Sub()
                                     form.btnStart.PerformClick()
