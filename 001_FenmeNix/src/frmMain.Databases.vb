@@ -115,7 +115,7 @@ Partial Public Class frmMain
         dlg.ShowDialog()
     End Sub
 
-    Private Sub ImportCMLLibraryToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuImportCML.Click
+    Private Sub mnuImportCML_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuImportCML.Click
         If dlgOpenCML.ShowDialog = Windows.Forms.DialogResult.OK Then
             Dim func() As Byte = Nothing
             Dim numfunc As UInt32 = 0
@@ -392,7 +392,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub btnSend_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDatabaseSend.Click
+    Private Sub btnDatabaseSend_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDatabaseSend.Click
         If cboDeviceType.Text = "" Or cboCodeSet.Text = "" Or cboCommand.Text = "" Then Exit Sub
         ' Format is P01:DBA:<device number, 2 digits>:<code set, 4 digits>:<1-based command index,
         ' 2 digits>. Device 3, code set "123" and the third command give "P01:DBA:03:0123:03".
@@ -407,7 +407,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub cboCommand_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboCommand.SelectedIndexChanged
-        ' Same format as btnSend_Click. The two must change together.
+        ' Same format as btnDatabaseSend_Click. The two must change together.
         txtDBCommand.Text = "P01:DBA:" & theDB.GetDeviceType(cboDeviceType.Text).DeviceNumber.ToString.PadLeft(2, "0") & ":" & cboCodeSet.Text.PadLeft(4, "0") & ":" & (cboCommand.SelectedIndex + 1).ToString.PadLeft(2, "0")
     End Sub
 

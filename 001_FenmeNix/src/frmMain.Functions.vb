@@ -12,7 +12,7 @@ Partial Public Class frmMain
 #End Region
 
 
-    Private Sub frmIRDevice_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim currentDomain As AppDomain
         currentDomain = AppDomain.CurrentDomain
         AddHandler currentDomain.UnhandledException, AddressOf MYExceptionHandler
@@ -259,7 +259,7 @@ Partial Public Class frmMain
         UpdateFormTitle()
     End Sub
 
-    Private Sub frmIRDevice_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmMain_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If Not Me.IRFile.Saved Then
             ' Prompt to save file.
             Dim response As MsgBoxResult

@@ -483,7 +483,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub btnTest_Click(sender As Object, e As EventArgs) Handles btnTestCCF.Click
+    Private Sub btnTestCCF_Click(sender As Object, e As EventArgs) Handles btnTestCCF.Click
         ' When no code is loaded, nothing is sent.
         If Not flowPanel.Controls.Count > 0 Then Exit Sub
 
