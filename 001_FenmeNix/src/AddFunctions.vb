@@ -49,7 +49,7 @@ Public Class AddFunctions
             For Each function_in_list As ListViewItem In lstFunctions.Items
                 ' Names in the list may be cut to 10 characters, so only the first 10 characters
                 ' of the new name are compared.
-                If function_in_list.Text = functionName.Substring(0, Math.Min(functionName.Length, 10)) Then
+                If function_in_list.Text = functionName.Substring(0, Math.Min(functionName.Length, FUNCTION_ID_LENGTH)) Then
                     If Not autoAdd Then MsgBox("This function name is already in the list of functions to add. Each function name must be unique.")
                     Exit Sub
                 End If
@@ -97,7 +97,7 @@ Public Class AddFunctions
                 End If
             Else
                 Dim newFunc As New IxdeNex.IRFunction
-                newFunc.FunctionID = functionName.Substring(0, Math.Min(functionName.Length, 10))
+                newFunc.FunctionID = functionName.Substring(0, Math.Min(functionName.Length, FUNCTION_ID_LENGTH))
                 Me.NewFunctions.Add(newFunc)
             End If
 

@@ -230,7 +230,7 @@ End Function
     End Function
 
     ''' <summary>
-    ''' Letters count from A = 10 because FUNCTION_ID_LENGTH is 10. For example, "1F" in base 16 is
+    ''' Letters count from A = 10, as hex digits do. For example, "1F" in base 16 is
     ''' 15 + 1*16 = 31.
     ''' </summary>
     Public Function baseN2dec(ByVal value, ByVal inBase) As String
@@ -243,7 +243,7 @@ End Function
             tChar = Mid(rvalue, i + 1, 1)
             If IsNumeric(tChar) = False Then 'For bases larger than 9
                 sOut = sOut + _
-                      ((Asc(tChar) - 65 + FUNCTION_ID_LENGTH) * inBase ^ (i))
+                      ((Asc(tChar) - 65 + 10) * inBase ^ (i))
             Else
                 sOut = sOut + _
                       (inBase ^ (i) * CInt(tChar))
@@ -270,7 +270,7 @@ Public Function dec2baseN(ByVal value, ByVal outBase) As String
     Do
         i = tmp Mod divisor
         tmp = Int(tmp / divisor)
-        If i >= FUNCTION_ID_LENGTH Then         'For bases larger than 9
+        If i >= 10 Then         'For bases larger than 9
             i = Chr(65 + i - 10)
         End If
         sOut = sOut & i

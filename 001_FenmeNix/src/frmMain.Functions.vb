@@ -368,7 +368,7 @@ Partial Public Class frmMain
                 ' The prefix leaves room for the number within 10 characters. A short name is cut
                 ' by the digit count instead. For example, "Up" gives "u1", "u2" and so on. The
                 ' prefix is never shorter than one character.
-                Dim quota As Integer = 10 - numericCount.ToString.Length
+                Dim quota As Integer = FUNCTION_ID_LENGTH - numericCount.ToString.Length
                 If quota > trimmedFunctionName.Length Then quota = trimmedFunctionName.Length - numericCount.ToString.Length
                 If quota < 1 Then quota = 1
                 functionID = trimmedFunctionName.Substring(0, quota).ToLower & numericCount.ToString
@@ -492,8 +492,8 @@ Partial Public Class frmMain
                 ' IDs may not contain '|', tab or newline, and they are cut to 10 characters. This
                 ' is the same limit GenerateAutoID keeps to.
                 Dim newFunction As String = Regex.Replace(newFunctionCtrl.Text, "[|\t\n]", "", RegexOptions.Multiline)
-                If newFunction.Length > 10 Then
-                    newFunction = newFunction.Substring(0, 10)
+                If newFunction.Length > FUNCTION_ID_LENGTH Then
+                    newFunction = newFunction.Substring(0, FUNCTION_ID_LENGTH)
                 End If
                 Dim found = GetFunctionByID(newFunction)
                 ' A match on this row's own function is not a duplicate, so re-confirming an
@@ -529,8 +529,8 @@ Partial Public Class frmMain
 #Region "Autocomplete"
     Private Sub gridFunctions_CellValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles gridFunctions.CellValidated
         ' Also cuts IDs to 10 characters after validation has passed.
-        If e.ColumnIndex = 1 AndAlso gridFunctions.Rows(e.RowIndex).Cells(e.ColumnIndex).Value.Length > 10 Then
-            gridFunctions.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = gridFunctions.Rows(e.RowIndex).Cells(e.ColumnIndex).Value.Substring(0, 10)
+        If e.ColumnIndex = 1 AndAlso gridFunctions.Rows(e.RowIndex).Cells(e.ColumnIndex).Value.Length > FUNCTION_ID_LENGTH Then
+            gridFunctions.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = gridFunctions.Rows(e.RowIndex).Cells(e.ColumnIndex).Value.Substring(0, FUNCTION_ID_LENGTH)
         End If
     End Sub
 

@@ -18,7 +18,7 @@ Partial Public Class frmMain
         For Each cell As DataGridViewCell In gridFunctions.SelectedCells
             ' While a column 1 cell is being edited, keystrokes are swallowed once the text
             ' reaches 10 characters.
-            If cell.IsInEditMode AndAlso cell.ColumnIndex = 1 AndAlso sender.Text.Length >= 10 Then e.Handled = True
+            If cell.IsInEditMode AndAlso cell.ColumnIndex = 1 AndAlso sender.Text.Length >= FUNCTION_ID_LENGTH Then e.Handled = True
         Next
     End Sub
 
