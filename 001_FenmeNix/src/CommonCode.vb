@@ -259,14 +259,12 @@ End Function
 Public Function dec2baseN(ByVal value, ByVal outBase) As String
     Dim sOut = ""
     Dim i As Object
-    Dim tChar
     Dim tmp
     Dim divisor
 
     divisor = outBase                  'Set to the base to be converted to
     tmp = value                     'Set the value to be converted
 
-    Dim result As Object
     Do
         i = tmp Mod divisor
         tmp = Int(tmp / divisor)
@@ -275,9 +273,7 @@ Public Function dec2baseN(ByVal value, ByVal outBase) As String
         End If
         sOut = sOut & i
     Loop Until tmp = 0
-    result = StrReverse(sOut)
-
-    Return result
+    Return StrReverse(sOut)
 
 End Function
 

@@ -65,7 +65,6 @@ Public Class ConvertIR
         Dim khzMHz As Integer
         Dim iFreqHz As Integer
         Dim LenArray As Integer
-        Dim ConvFreq As Integer
         Dim Loop1 As Integer
         Dim arrTemp() As String = Split(strInput, ",")
 
@@ -77,8 +76,6 @@ Public Class ConvertIR
 
         ' The once-sequence count is always 0000, so every pair lands in the repeat sequence.
         Dim strProntoHexLine As String = "0000 " & toProntoHex(iFreqHz) & " 0000 "
-
-        Loop1 = 0
 
         Dim strData As String = ""
         ' Fields 1 and 2 are skipped. Burst times start at field 3.
@@ -117,8 +114,8 @@ Public Class ConvertIR
             Return "Error: Please enter a valid hex code sequence."
         End If
 
-        Dim arrTemp(), strTemp, strReturn As String
-        Dim Speed, x, LenArray, FirstPair, FirstSequence, ConvFreq, KHzMHz As Integer
+        Dim arrTemp(), strReturn As String
+        Dim Speed, x, LenArray, FirstPair, KHzMHz As Integer
         Dim arrSections() As Char = {" "c}
         arrTemp = strInput.Split(arrSections, 1024, StringSplitOptions.RemoveEmptyEntries)
         LenArray = arrTemp.Length
@@ -133,7 +130,6 @@ Public Class ConvertIR
             FirstPair = 2
         End If
         strReturn = KHzMHz.ToString() + "," + iRepeatcount.ToString() + ",1"
-        x = 0
         For Loop1 As Integer = 2 + FirstPair To LenArray - 1
             x = Val("&H" & arrTemp(Loop1))
             strReturn = strReturn + "," + x.ToString()

@@ -104,9 +104,6 @@ Public Class SerialComms
     Public Sub Shutdown()
         Me.SerialPortClosing = True
         Try
-        Catch ex As Exception
-        End Try
-        Try
             SendProcessor.Abort()
         Catch ex As Exception
         End Try

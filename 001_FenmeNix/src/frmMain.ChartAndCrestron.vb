@@ -42,7 +42,7 @@ Partial Public Class frmMain
             ' Each match pairs a level token ("00" or "01") with a two-hex-digit duration that
             ' follows it.
             Dim matchColl As MatchCollection = Regex.Matches(waveData, "(00|01)([0-F]{2})")
-            Dim lastIndex As Integer = 0, lastLevel As Integer = 0
+            Dim lastIndex As Integer = 0
 
             For Each match As Match In matchColl
                 If match.Groups.Count > 2 Then
@@ -56,7 +56,6 @@ Partial Public Class frmMain
                     newSeries.Points(index).ToolTip = duration * 25 & " uS"
                     ' X accumulates, so each new point starts where the previous duration ended.
                     lastIndex += duration * 25
-                    lastLevel = level
                 End If
             Next
 

@@ -1,7 +1,6 @@
 Imports IxdeNex
 
 Imports System.IO.Ports
-Imports FenmeNix.IRLearner
 
 Imports System.Net.Sockets
 
@@ -17,7 +16,6 @@ Partial Public Class frmMain
             lblComPortStatus.Text = "Connected"
             lblComPortStatus.ForeColor = Color.Green
             lblComPortStatus.Font = New Font(lblComPortStatus.Font, FontStyle.Bold)
-            Dim msg As String = ""
             ' When status is True, CommonCode.IRLearner.SerialPort must already be set, because
             ' its port name is read here.
             lblComPort.Text = CommonCode.IRLearner.SerialPort.PortName

@@ -13,9 +13,7 @@ Partial Public Class frmMain
 
 
     Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim currentDomain As AppDomain
-        currentDomain = AppDomain.CurrentDomain
-        AddHandler currentDomain.UnhandledException, AddressOf MYExceptionHandler
+        AddHandler AppDomain.CurrentDomain.UnhandledException, AddressOf MYExceptionHandler
         AddHandler Application.ThreadException, AddressOf MYThreadHandler
         ' Carries values over from an earlier install's settings once, then clears the flag so it
         ' does not run again.

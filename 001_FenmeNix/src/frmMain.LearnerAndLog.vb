@@ -42,7 +42,7 @@ Partial Public Class frmMain
         While IRFile.DeviceID = ""
 
             Dim result = MsgBox("Before saving, you must enter a Device ID into the IR File Details.", MsgBoxStyle.OkCancel, "Enter File Details")
-            If result = MsgBoxResult.Cancel Then Exit Function
+            If result = MsgBoxResult.Cancel Then Return False
             btnMoreDetails_Click(Nothing, Nothing)
 
         End While
@@ -276,8 +276,6 @@ Partial Public Class frmMain
     End Sub
 
     Public Sub WatchComPort()
-        Dim CommPorts() As String = SerialPort.GetPortNames
-
         ' This loop never returns and polls once a second, so it must run off the UI thread. Any
         ' exception is reported as a disconnect, and polling continues.
         While (1)
