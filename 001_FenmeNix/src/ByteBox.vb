@@ -93,23 +93,23 @@ Public Class ByteBox
 
     Private Sub ByteBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
         'sort of backwards here - we are checking for state when invalid vs valid here
-        Dim min As Integer
+        Dim notDigit As Integer
         If e.KeyChar >= "0" AndAlso e.KeyChar <= "9" Then
-            min = 0
+            notDigit = 0
         Else
-            min = 1
+            notDigit = 1
         End If
 
-        Dim min2 As Integer
+        Dim notHexLetter As Integer
         ' Only lowercase a-f pass this check, so uppercase hex letters are blocked when typed.
         If e.KeyChar >= "a" AndAlso e.KeyChar <= "f" Then
-            min2 = 0
+            notHexLetter = 0
         Else
-            min2 = 1
+            notHexLetter = 1
         End If
 
         'prevent invalid entry
-        If min = 1 And min2 = 1 Then
+        If notDigit = 1 And notHexLetter = 1 Then
             ' Backspace must stay allowed, or typed digits could not be erased.
             If (e.KeyChar <> ChrW(System.Windows.Forms.Keys.Back)) And (e.KeyChar <> "DEL") Then e.Handled = True
         End If

@@ -38,9 +38,9 @@ Public Class CrestronIRFunction
         End Set
     End Property
 
-    Public Sub New(name__1 As String, id__2 As Integer)
-        Name = name__1
-        ID = id__2
+    Public Sub New(name As String, id As Integer)
+        Me.Name = name
+        Me.ID = id
     End Sub
 
     Public Sub SwapData()

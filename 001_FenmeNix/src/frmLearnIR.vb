@@ -5,7 +5,7 @@ Public Class frmLearnIR
     Dim currentFunction As Integer = 0
     Dim functionError As Boolean = False
     Public Delegate Sub Invoker()
-    Public Delegate Sub InvokerProgress(max As Integer, min As Integer, msg As String, state As Boolean)
+    Public Delegate Sub InvokerProgress(max As Integer, value As Integer, msg As String, startEnabled As Boolean)
     Public Delegate Sub UpdateMessagesInvoker(name As String, msg As String)
 
     ''' <summary>
@@ -195,16 +195,16 @@ Public Class frmLearnIR
         End If
     End Sub
 
-    Private Sub UpdateProgress(max As Integer, min As Integer, msg As String, state As Boolean)
+    Private Sub UpdateProgress(max As Integer, value As Integer, msg As String, startEnabled As Boolean)
         'frmLearnIR - Also called within a thread - need to invoke!
         If Me.InvokeRequired Then
             Dim d As New InvokerProgress(AddressOf UpdateProgress)
-            Me.Invoke(d, New Object() {max, min, msg, state})
+            Me.Invoke(d, New Object() {max, value, msg, startEnabled})
         Else
             lblFunctionCount.Text = msg
             progressBar.Maximum = max
-            progressBar.Value = min
-            btnStart.Enabled = state
+            progressBar.Value = value
+            btnStart.Enabled = startEnabled
         End If
     End Sub
 
