@@ -265,14 +265,14 @@ namespace IxdeNex
             if (WELLERIOFile.IRFunctions == null)
                 return null;
             //Take WELLERIO information
-            result.AddRange(enc.GetBytes(WELLERIOFile.DeviceID.PadRight(10, (char)0xff)));
-            result.AddRange(enc.GetBytes(WELLERIOFile.Manufacturer.PadRight(20, (char)0xff)));
-            result.AddRange(enc.GetBytes(WELLERIOFile.DeviceModel.PadRight(20, (char)0xff)));
-            result.AddRange(enc.GetBytes(WELLERIOFile.RemoteModel.PadRight(20, (char)0xff)));
-            result.AddRange(enc.GetBytes(WELLERIOFile.Description.PadRight(100, (char)0xff)));
-            result.AddRange(enc.GetBytes(WELLERIOFile.FileName.PadRight(50, (char)0xff)));
-            result.AddRange(enc.GetBytes(WELLERIOFile.LastModified.PadRight(10, (char)0xff)));
-            result.AddRange(enc.GetBytes(WELLERIOFile.DeviceFamily.PadRight(20, (char)0xff)));
+            result.AddRange(enc.GetBytes(WELLERIOFile.DeviceID.PadRight(IRFile.DeviceIDLen, (char)0xff)));
+            result.AddRange(enc.GetBytes(WELLERIOFile.Manufacturer.PadRight(IRFile.ManufacturerLen, (char)0xff)));
+            result.AddRange(enc.GetBytes(WELLERIOFile.DeviceModel.PadRight(IRFile.DeviceModelLen, (char)0xff)));
+            result.AddRange(enc.GetBytes(WELLERIOFile.RemoteModel.PadRight(IRFile.RemoteModelLen, (char)0xff)));
+            result.AddRange(enc.GetBytes(WELLERIOFile.Description.PadRight(IRFile.DescriptionLen, (char)0xff)));
+            result.AddRange(enc.GetBytes(WELLERIOFile.FileName.PadRight(IRFile.FileNameLen, (char)0xff)));
+            result.AddRange(enc.GetBytes(WELLERIOFile.LastModified.PadRight(IRFile.LastModifiedLen, (char)0xff)));
+            result.AddRange(enc.GetBytes(WELLERIOFile.DeviceFamily.PadRight(IRFile.DeviceFamilyLen, (char)0xff)));
 
             result.AddRange(enc.GetBytes("{WELLERIO}"));
             for (int i = 0; i < WELLERIOFile.IRFunctions.Count; i++)
@@ -308,14 +308,14 @@ namespace IxdeNex
             if (WELLERIOEntry.Length < 256)
                 throw new ArgumentException("Error: Checksum doesn't match. Corrupted CFIRX file!");
 
-            WELLERIOFile.DeviceID = enc.GetString(WELLERIOEntry, 0, 10).TrimEnd((char)0xff);
-            WELLERIOFile.Manufacturer = enc.GetString(WELLERIOEntry, 10, 20).TrimEnd((char)0xff);
-            WELLERIOFile.DeviceModel = enc.GetString(WELLERIOEntry, 30, 20).TrimEnd((char)0xff);
-            WELLERIOFile.RemoteModel = enc.GetString(WELLERIOEntry, 50, 20).TrimEnd((char)0xff);
-            WELLERIOFile.Description = enc.GetString(WELLERIOEntry, 70, 100).TrimEnd((char)0xff);
-            WELLERIOFile.FileName = enc.GetString(WELLERIOEntry, 170, 50).TrimEnd((char)0xff);
-            WELLERIOFile.LastModified = enc.GetString(WELLERIOEntry, 220, 10).TrimEnd((char)0xff);
-            WELLERIOFile.DeviceFamily = enc.GetString(WELLERIOEntry, 230, 20).TrimEnd((char)0xff);
+            WELLERIOFile.DeviceID = enc.GetString(WELLERIOEntry, IRFile.DeviceIDIndex, IRFile.DeviceIDLen).TrimEnd((char)0xff);
+            WELLERIOFile.Manufacturer = enc.GetString(WELLERIOEntry, IRFile.ManufacturerIndex, IRFile.ManufacturerLen).TrimEnd((char)0xff);
+            WELLERIOFile.DeviceModel = enc.GetString(WELLERIOEntry, IRFile.DeviceModelIndex, IRFile.DeviceModelLen).TrimEnd((char)0xff);
+            WELLERIOFile.RemoteModel = enc.GetString(WELLERIOEntry, IRFile.RemoteModelIndex, IRFile.RemoteModelLen).TrimEnd((char)0xff);
+            WELLERIOFile.Description = enc.GetString(WELLERIOEntry, IRFile.DescriptionIndex, IRFile.DescriptionLen).TrimEnd((char)0xff);
+            WELLERIOFile.FileName = enc.GetString(WELLERIOEntry, IRFile.FileNameIndex, IRFile.FileNameLen).TrimEnd((char)0xff);
+            WELLERIOFile.LastModified = enc.GetString(WELLERIOEntry, IRFile.LastModifiedIndex, IRFile.LastModifiedLen).TrimEnd((char)0xff);
+            WELLERIOFile.DeviceFamily = enc.GetString(WELLERIOEntry, IRFile.DeviceFamilyIndex, IRFile.DeviceFamilyLen).TrimEnd((char)0xff);
 
             if (enc.GetString(WELLERIOEntry, 250, 10) == "{WELLERIO}")
             {
