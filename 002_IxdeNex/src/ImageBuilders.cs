@@ -402,8 +402,8 @@ namespace IxdeNex
             if (total_bytes % 256 > 0)
                 total_pages++;
 
-            cfirx_buff.PutBytes(System.BitConverter.GetBytes(end_addr), 4, 4);	//Store end_addr
-            cfirx_buff.PutBytes(System.BitConverter.GetBytes(total_pages), 8, 4);	//Store total pages
+            cfirx_buff.PutBytes(System.BitConverter.GetBytes(end_addr), CFIRX_END_ADDR_SPIADDR, 4);	//Store end_addr
+            cfirx_buff.PutBytes(System.BitConverter.GetBytes(total_pages), CFIRX_TOTAL_PAGES_SPIADDR, 4);	//Store total pages
             cfirx_buff.PutBytes(System.BitConverter.GetBytes(File_version), CFIRX_FILE_VERSION, 4);			// Store the file version indicator
             UInt32 checksum = 0;
             for (uint i = (uint)CFIRX_END_ADDR_SPIADDR; i <= end_addr; i++)
