@@ -243,7 +243,7 @@ namespace IxdeNex
         public const UInt32 CFIRX_CHECKSUM_SPIADDR = 0; //Checksum starts from 0 to ending of last CFIRX entry
         public const UInt32 CFIRX_END_ADDR_SPIADDR = 4; //Store the ending of last CFIRX entry
         public const UInt32 CFIRX_TOTAL_PAGES_SPIADDR = 8; //Store total CFIRX pages
-        public const UInt32 CFIRX_FILE_VERSION = 12; //Storing file version
+        public const UInt32 CFIRX_FILE_VERSION_SPIADDR = 12; //Storing file version
         public const UInt32 CFIRX_VECTOR_PAGE0_SPIADDR = 0x100;
         public const UInt32 CFIRX_VECTOR_PAGE1_SPIADDR = 0x200;
         public const UInt32 CFIRX_VECTOR_PAGE2_SPIADDR = 0x300;
@@ -404,7 +404,7 @@ namespace IxdeNex
 
             cfirx_buff.PutBytes(System.BitConverter.GetBytes(end_addr), CFIRX_END_ADDR_SPIADDR, 4);	//Store end_addr
             cfirx_buff.PutBytes(System.BitConverter.GetBytes(total_pages), CFIRX_TOTAL_PAGES_SPIADDR, 4);	//Store total pages
-            cfirx_buff.PutBytes(System.BitConverter.GetBytes(File_version), CFIRX_FILE_VERSION, 4);			// Store the file version indicator
+            cfirx_buff.PutBytes(System.BitConverter.GetBytes(File_version), CFIRX_FILE_VERSION_SPIADDR, 4);			// Store the file version indicator
             UInt32 checksum = 0;
             for (uint i = (uint)CFIRX_END_ADDR_SPIADDR; i <= end_addr; i++)
             {
