@@ -24,7 +24,7 @@ namespace IxdeNex
         public const UInt32 CFIRRLS_IRRULE_ENTRIES_COUNT_SPIADDR = 0x32001C; //Storing how many IRRule entries
         public const UInt32 CFIRRLS_FILE_VERSION_SPIADDR = 0x32001E; //Storing file version
         public const UInt32 CFIRRLS_MACRO_ENTRIES_SPIADDR = 0x320100;
-        public const UInt32 CFIRRLS_FIRST_PAGE = CFIRRLS_START_SPIADDR / 256;
+        public const UInt32 CFIRRLS_FIRST_PAGE = CFIRRLS_START_SPIADDR / SIZE_OF_BOOT_PAGE;
         public const UInt32 CFIRRLS_LAST_PAGE = CFIRRLS_FIRST_PAGE + 0xE00 - 1; //Last page
         //*******************************************
 
@@ -83,8 +83,8 @@ namespace IxdeNex
             UInt32 total_cfirx_bytes = (UInt32)(SIZE_OF_BOOT_PAGE + macro_entries_array.Length + direct_cmd_entries_array.Length + irrule_entries_array.Length); //calculate total bytes that will be writen to SPI
             end_addr = CFIRRLS_START_SPIADDR + total_cfirx_bytes - 1;
 
-            total_pages = total_cfirx_bytes / 256;
-            if (total_cfirx_bytes % 256 > 0)
+            total_pages = total_cfirx_bytes / SIZE_OF_BOOT_PAGE;
+            if (total_cfirx_bytes % SIZE_OF_BOOT_PAGE > 0)
                 total_pages++;
 
             cfirx_buff.PutBytes(System.BitConverter.GetBytes(end_addr), CFIRRLS_END_ADDR_SPIADDR, 4);
