@@ -52,7 +52,7 @@ namespace IxdeNex
         #endregion
 
         #region getBytes(IRRuleCollection IRRuleCol)
-        //Convert WELLERIORuleCollection to Array
+        //Convert IRRuleCollection to Array
         public static System.Array getBytes(IRRuleCollection IRRuleCol)
         {
             List<string> lines = new List<string>();
@@ -125,7 +125,7 @@ namespace IxdeNex
         #endregion
 
         #region fromBytes(string bytes_string)
-        //Convert String to WELLERIORuleCollection. bytes_string is result of the getBytes method.
+        //Convert String to IRRuleCollection. bytes_string is result of the getBytes method.
         public static IRRuleCollection fromBytes(string bytes_string)
         {
             IRRuleCollection IRRuleCol = new IRRuleCollection();
@@ -361,7 +361,7 @@ namespace IxdeNex
             { return false; }
         }
         #region getBytes (List<IRFile> myIRFiles)
-        //Convert a WELLERIOFile to a CFIRX array.  Does not save to file
+        //Convert a List<IRFile> to a CFIRX array.  Does not save to file
         public static System.Array getBytes(List<IRFile> myIRFiles)
         {
             List<string> lines = new List<string>();
