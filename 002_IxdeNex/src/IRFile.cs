@@ -35,7 +35,7 @@ namespace IxdeNex
         string devicemodel = "";
         string remotemodel = "";
         string description = "";
-        string filemame = "";
+        string filename = "";
         string lastmodified = "";
         string devicefamily = "";
 
@@ -122,14 +122,14 @@ namespace IxdeNex
         {
             get
             {
-                return filemame;
+                return filename;
             }
             set
             {
                 if (value.Length > IRFile.FileNameLen)
                     throw new ArgumentOutOfRangeException("FileName length greater than " + IRFile.FileNameLen + " bytes");
                 else
-                    filemame = value;
+                    filename = value;
             }
         }
 
