@@ -178,7 +178,7 @@ namespace IxdeNex
             string protocol = "";
             irCode = IRFunction.IRData.Header + IRFunction.IRData.Repeater;
             // wFrqDiv is written as it stands, with no conversion.
-            protocol = string.Concat(new object[] { EncloseBrackets("CFREQUENCY=", IRFunction.wFrqDiv.ToString()), EncloseBrackets("LOGIC0_TIME=", "350/350"), EncloseBrackets("LOGIC1_TIME=", "350/1000") });
+            protocol = string.Concat(new object[] { EncloseBrackets(CARRIER_FREQ, IRFunction.wFrqDiv.ToString()), EncloseBrackets(LOGIC0_TIME, "350/350"), EncloseBrackets(LOGIC1_TIME, "350/1000") });
             IR_STATE state = IR_STATE.PREAMBLE;
             string bits = "";
             while (irCode.Length > 0)
@@ -194,7 +194,7 @@ namespace IxdeNex
                         {
                             throw new ArgumentException("Decipher_Daikin: PREAMBLE not found");
                         }
-                        protocol = protocol + EncloseBrackets("PREAMBLE=", "4700/2600");
+                        protocol = protocol + EncloseBrackets(PREAMBLE, "4700/2600");
                         state = IR_STATE.DATA;
                         break;
 
@@ -225,10 +225,10 @@ namespace IxdeNex
                                 for (int i = 0; i < byteCount; i++)
                                 {
                                     int startIndex = i * 8;
-                                    protocol = protocol + EncloseBrackets("DATA=", bits.Substring(startIndex, 8));
+                                    protocol = protocol + EncloseBrackets(DATA, bits.Substring(startIndex, 8));
                                 }
                                 bits = "";
-                                protocol = protocol + EncloseBrackets("INTERFLASH=", "350/20000");
+                                protocol = protocol + EncloseBrackets(INTERFLASH, "350/20000");
                                 state = IR_STATE.INTERFLASH;
                                 break;
                             }
@@ -240,7 +240,7 @@ namespace IxdeNex
                     // Whatever pair follows an interflash is logged as a preamble without being
                     // checked, and decoding resumes in DATA.
                     case IR_STATE.INTERFLASH:
-                        protocol = protocol + EncloseBrackets("PREAMBLE=", "4700/2600");
+                        protocol = protocol + EncloseBrackets(PREAMBLE, "4700/2600");
                         state = IR_STATE.DATA;
                         break;
                 }

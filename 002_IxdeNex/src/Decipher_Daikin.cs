@@ -168,7 +168,7 @@ namespace IxdeNex
             string irCode = "";
             string protocol = "";
             irCode = IRFunction.IRData.Header + IRFunction.IRData.Repeater;
-            protocol = string.Concat(new object[] { EncloseBrackets("CFREQUENCY=", IRFunction.wFrqDiv.ToString()), EncloseBrackets("LOGIC0_TIME=", "400/650"), EncloseBrackets("LOGIC1_TIME=", "400/1750") });
+            protocol = string.Concat(new object[] { EncloseBrackets(CARRIER_FREQ, IRFunction.wFrqDiv.ToString()), EncloseBrackets(LOGIC0_TIME, "400/650"), EncloseBrackets(LOGIC1_TIME, "400/1750") });
             IR_STATE state = IR_STATE.PREAMBLE;
             string bits = "";
             while (irCode.Length > 0)
@@ -184,7 +184,7 @@ namespace IxdeNex
                         {
                             throw new ArgumentException("Decipher_Daikin: PREAMBLE not found");
                         }
-                        protocol = protocol + EncloseBrackets("PREAMBLE=", markDuration + "/" + spaceDuration);
+                        protocol = protocol + EncloseBrackets(PREAMBLE, markDuration + "/" + spaceDuration);
                         state = IR_STATE.DATA;
                         break;
 
@@ -214,10 +214,10 @@ namespace IxdeNex
                                 for (int i = 0; i < byteCount; i++)
                                 {
                                     int startIndex = i * 8;
-                                    protocol = protocol + EncloseBrackets("DATA=", bits.Substring(startIndex, 8));
+                                    protocol = protocol + EncloseBrackets(DATA, bits.Substring(startIndex, 8));
                                 }
                                 bits = "";
-                                protocol = protocol + EncloseBrackets("INTERFLASH=", markDuration + "/" + spaceDuration);
+                                protocol = protocol + EncloseBrackets(INTERFLASH, markDuration + "/" + spaceDuration);
                                 state = IR_STATE.INTERFLASH;
                                 break;
                             }
@@ -231,7 +231,7 @@ namespace IxdeNex
                     case IR_STATE.INTERFLASH:
                         if (bitType == IR_BIT_TYPE.PREAMBLE)
                         {
-                            protocol = protocol + EncloseBrackets("PREAMBLE=", markDuration + "/" + spaceDuration);
+                            protocol = protocol + EncloseBrackets(PREAMBLE, markDuration + "/" + spaceDuration);
                             state = IR_STATE.DATA;
                         }
                         break;
