@@ -174,11 +174,9 @@ namespace IxdeNex
         /// </summary>
         public static string GetProtocol(IRFunction IRFunction)
         {
-            string irCode = "";
-            string protocol = "";
-            irCode = IRFunction.IRData.Header + IRFunction.IRData.Repeater;
+            string irCode = IRFunction.IRData.Header + IRFunction.IRData.Repeater;
             // wFrqDiv is written as it stands, with no conversion.
-            protocol = string.Concat(new object[] { EncloseBrackets(CARRIER_FREQ, IRFunction.wFrqDiv.ToString()), EncloseBrackets(LOGIC0_TIME, "350/350"), EncloseBrackets(LOGIC1_TIME, "350/1000") });
+            string protocol = EncloseBrackets(CARRIER_FREQ, IRFunction.wFrqDiv.ToString()) + EncloseBrackets(LOGIC0_TIME, "350/350") + EncloseBrackets(LOGIC1_TIME, "350/1000");
             IR_STATE state = IR_STATE.PREAMBLE;
             string bits = "";
             while (irCode.Length > 0)

@@ -165,10 +165,8 @@ namespace IxdeNex
         /// </summary>
         public static string GetProtocol(IRFunction IRFunction)
         {
-            string irCode = "";
-            string protocol = "";
-            irCode = IRFunction.IRData.Header + IRFunction.IRData.Repeater;
-            protocol = string.Concat(new object[] { EncloseBrackets(CARRIER_FREQ, IRFunction.wFrqDiv.ToString()), EncloseBrackets(LOGIC0_TIME, "400/650"), EncloseBrackets(LOGIC1_TIME, "400/1750") });
+            string irCode = IRFunction.IRData.Header + IRFunction.IRData.Repeater;
+            string protocol = EncloseBrackets(CARRIER_FREQ, IRFunction.wFrqDiv.ToString()) + EncloseBrackets(LOGIC0_TIME, "400/650") + EncloseBrackets(LOGIC1_TIME, "400/1750");
             IR_STATE state = IR_STATE.PREAMBLE;
             string bits = "";
             while (irCode.Length > 0)
