@@ -65,10 +65,10 @@ namespace IxdeNex
             //Following Daikin protocol design vary from mode
             if(HeaderStr.Length == 112)
             {
-                decimal TempSetting = 0;
-                int Mode = 0;
-                int Fan_Speed = 0;
-                string sTimer="", sOnTimer = "", sOffTimer="";
+                decimal TempSetting;
+                int Mode;
+                int Fan_Speed;
+                string sTimer;
 
                 //spilt temperature setting 11-18 and 27-34
                 
@@ -131,7 +131,7 @@ namespace IxdeNex
         {
             int TempSetting, hour, minute;
 
-            TempSetting = (int)Int32.Parse(value, System.Globalization.NumberStyles.HexNumber);
+            TempSetting = Int32.Parse(value, System.Globalization.NumberStyles.HexNumber);
             hour = (TempSetting / 10);
             minute = 0;
 
