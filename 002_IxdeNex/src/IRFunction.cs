@@ -128,9 +128,6 @@ namespace IxdeNex
             {
                 return "";
             }
-            String wFrqDivStr;  
-               
-            wFrqDivStr = wFrqDiv.ToString("X").PadLeft(4, '0');
 
             return IRTranslator.STR_To_RAW(this);   
             
@@ -163,10 +160,6 @@ namespace IxdeNex
             {
                 return "";
             }
-
-            string wFrqDivStr;
-            wFrqDivStr = wFrqDiv.ToString("X").PadLeft(4, '0');
-            
 
             switch(brand)
             {
