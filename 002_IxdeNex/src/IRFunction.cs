@@ -55,7 +55,7 @@ namespace IxdeNex
         /// </summary>
         public void Set_STR(string IRCodeStr)
         {
-            String IDMask, MinReapeatStr, HeaderLenStr, RepeaterLenStr, wFrqDivStr;
+            String IDMask, MinRepeatStr, HeaderLenStr, RepeaterLenStr, wFrqDivStr;
                
             
             try
@@ -67,7 +67,7 @@ namespace IxdeNex
                 // The leading length field is not checked against the string; a shorter or longer
                 // string is read the same way.
                 IDMask = IRCodeStr.Substring(0, 4);
-                MinReapeatStr = IRCodeStr.Substring(4, 2);
+                MinRepeatStr = IRCodeStr.Substring(4, 2);
                 IDMask = IRCodeStr.Substring(6, 2);
                 HeaderLenStr = IRCodeStr.Substring(8, 4);
                 RepeaterLenStr = IRCodeStr.Substring(12, 4);
@@ -83,7 +83,7 @@ namespace IxdeNex
                 IRData.Header = Header;
                 IRData.Repeater = Repeater;
 
-                this.MinRepeats = Int32.Parse(MinReapeatStr, System.Globalization.NumberStyles.HexNumber);
+                this.MinRepeats = Int32.Parse(MinRepeatStr, System.Globalization.NumberStyles.HexNumber);
                 wFrqDiv = Int32.Parse(wFrqDivStr, System.Globalization.NumberStyles.HexNumber);
             }
             catch
