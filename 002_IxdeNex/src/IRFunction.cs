@@ -55,7 +55,7 @@ namespace IxdeNex
         /// </summary>
         public void Set_STR(string IRCodeStr)
         {
-            String IDMask, MinRepeatStr, HeaderLenStr, RepeaterLenStr, wFrqDivStr;
+            String MinRepeatStr, HeaderLenStr, RepeaterLenStr, wFrqDivStr;
                
             
             try
@@ -66,9 +66,7 @@ namespace IxdeNex
 
                 // The leading length field is not checked against the string; a shorter or longer
                 // string is read the same way.
-                IDMask = IRCodeStr.Substring(0, 4);
                 MinRepeatStr = IRCodeStr.Substring(4, 2);
-                IDMask = IRCodeStr.Substring(6, 2);
                 HeaderLenStr = IRCodeStr.Substring(8, 4);
                 RepeaterLenStr = IRCodeStr.Substring(12, 4);
                 wFrqDivStr = IRCodeStr.Substring(16, 4);
