@@ -180,7 +180,7 @@ namespace IxdeNex
 
                 // The constant over the divisor gives the frequency; a divisor of 0x6D gives about
                 // 38.03.
-                Freq = 4145.146f / (float)wFrqDiv;
+                Freq = 4145.146f / wFrqDiv;
                 return Freq.ToString();
             }
             else
@@ -248,8 +248,7 @@ namespace IxdeNex
             byte[] RepeaterHex;
 
             byte Min_Repeater = (byte)MinRepeats;
-            byte SubRepeater = (byte)0;
-            int wFrqDivTemp = wFrqDiv;
+            byte SubRepeater = 0;
 
             // Odd-length strings drop their last hex digit in the byte form.
             HeaderLen = (IRData.Header.Length)/2;            
@@ -267,7 +266,7 @@ namespace IxdeNex
                 IRCodeBuffer.Add(SubRepeater);
                 IRCodeBuffer.AddRange(BitConverter.GetBytes((UInt16)HeaderLen));
                 IRCodeBuffer.AddRange(BitConverter.GetBytes((UInt16)RepeaterLen));
-                IRCodeBuffer.AddRange(BitConverter.GetBytes((UInt16)wFrqDivTemp));
+                IRCodeBuffer.AddRange(BitConverter.GetBytes((UInt16)wFrqDiv));
                 IRCodeBuffer.AddRange(HeaderHex);
                 IRCodeBuffer.AddRange(RepeaterHex);
                 int IRLen = IRCodeBuffer.Count;
