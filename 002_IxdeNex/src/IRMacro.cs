@@ -41,7 +41,7 @@ namespace IxdeNex
             // records actually sliced out of the action bytes.
             byte actionCount = bytes[7 + nameLength];
             byte[] actionBytes = new byte[((length - 2) - nameLength) - 1];
-            Array.Copy(bytes, (int) (7 + (nameLength + 1)), actionBytes, 0, actionBytes.Length);
+            Array.Copy(bytes, 7 + (nameLength + 1), actionBytes, 0, actionBytes.Length);
             List<byte[]> list = Helper.slice_action_entries(actionBytes);
             if (actionCount != list.Count)
             {
@@ -76,7 +76,7 @@ namespace IxdeNex
             result.AddRange(nameLengthBytes);
             result.AddRange(nameBytes);
             result.Add(actionCount);
-            result.AddRange((byte[]) (actionBytes.ToArray(typeof(byte)) as byte[]));
+            result.AddRange(actionBytes.ToArray(typeof(byte)) as byte[]);
             result.Add((byte) 0x7d);
             return (result.ToArray(typeof(byte)) as byte[]);
         }

@@ -53,7 +53,7 @@ namespace IxdeNex
             // address, name length, name and code. Removing those fixed 8 bytes and the name
             // leaves the code size.
             byte[] codeBytes = new byte[(ushort) ((length - 1) - 1 - 4 - 2 - nameLength)];
-            Array.Copy(bytes, (int) (11 + nameLength), codeBytes, 0, codeBytes.Length);
+            Array.Copy(bytes, 11 + nameLength, codeBytes, 0, codeBytes.Length);
             IRFunction function = new IRFunction();
             function.Set_HEX(codeBytes);
             this.ircode_str = function.Get_STR();
