@@ -176,7 +176,6 @@ namespace IxdeNex
         public static string cmd_bytes_to_cmd_string(byte[] data)
         {
             System.Text.StringBuilder sb = new System.Text.StringBuilder();
-            string a = "";
 
             if (!Helper.validate_cf_command_byte(data))
             {
@@ -184,14 +183,13 @@ namespace IxdeNex
             }
 
             sb.Append("\\xF2");
-            sb.Append("\\x" + ((byte)data[1]).ToString("X").PadLeft(2, '0'));
+            sb.Append("\\x" + data[1].ToString("X").PadLeft(2, '0'));
             sb.Append("\\xF3");
             for (int i = 3; i < 10; i++)
             {
                 if (data[i] < 0x20 || data[i] > 0x7F)
                 {
-                    a = "\\x" + ((byte)data[i]).ToString("X").PadLeft(2, '0');
-                    sb.Append(a);
+                    sb.Append("\\x" + data[i].ToString("X").PadLeft(2, '0'));
                 }
                 else
                 {
@@ -204,8 +202,7 @@ namespace IxdeNex
             {
                 if (data[i] < 0x20 || data[i] > 0x7F)
                 {
-                    a = "\\x" + ((byte)data[i]).ToString("X").PadLeft(2, '0');
-                    sb.Append(a);
+                    sb.Append("\\x" + data[i].ToString("X").PadLeft(2, '0'));
                 }
                 else
                 {
