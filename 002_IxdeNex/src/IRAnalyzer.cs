@@ -9,8 +9,6 @@ namespace IxdeNex
     /// </summary>
     public class IRAnalyzer
     {
-        private const byte Variant = 3;
-
         /// <summary>
         /// Input is 4-char pairs of level and count; returns bursts that end in an off run longer
         /// than the limit.
@@ -26,9 +24,7 @@ namespace IxdeNex
             while (IRCode != "")
             {
                 string status;
-                string timercnt;
                 status = IRCode.Substring(0, 2);
-                timercnt = IRCode.Substring(2, 2);
                 if (status == "00")
                 {
                     IRCode = IRCode.Remove(0, 4);
@@ -85,7 +81,7 @@ namespace IxdeNex
         private static string GetMostOccurance(List<string> IRGroup)
         {
             string Occured_IDStr = "";
-            string TempCheck = ""; ;
+            string TempCheck = "";
             string TempStr = "";
             int Occurance_Count;
 
