@@ -101,7 +101,7 @@ namespace IxdeNex
             {
                 checksum += cfirx_buff.app[i];
             }
-            cfirx_buff.PutBytes(BitConverter.GetBytes(checksum), (uint)CFIRRLS_START_SPIADDR, 4);
+            cfirx_buff.PutBytes(BitConverter.GetBytes(checksum), CFIRRLS_START_SPIADDR, 4);
 
             byte[] one_page_bytes = new byte[SIZE_OF_BOOT_PAGE];
             UInt32 addr = 0;
@@ -111,7 +111,7 @@ namespace IxdeNex
 
             for (UInt32 i = 0; i < total_pages; i++)
             {
-                addr = (UInt32)(CFIRRLS_START_SPIADDR + i * SIZE_OF_BOOT_PAGE);
+                addr = CFIRRLS_START_SPIADDR + i * SIZE_OF_BOOT_PAGE;
                 addr_string = Helper.convert_hex_to_ascii_hex(System.BitConverter.GetBytes(addr));
                 cfirx_buff.GetBytes(one_page_bytes, addr, SIZE_OF_BOOT_PAGE);
                 string one_page_bytes_string = Helper.convert_hex_to_ascii_hex(one_page_bytes);
@@ -397,7 +397,7 @@ namespace IxdeNex
             UInt32 end_addr = starting_addr - 1;	// point to real CFIRX entry end addr
             UInt32 total_pages;
 
-            uint total_bytes = (uint)(end_addr - CFIRX_START_SPIADDR + 1);
+            uint total_bytes = end_addr - CFIRX_START_SPIADDR + 1;
             total_pages = total_bytes / 256;
             if (total_bytes % 256 > 0)
                 total_pages++;
@@ -406,9 +406,9 @@ namespace IxdeNex
             cfirx_buff.PutBytes(System.BitConverter.GetBytes(total_pages), CFIRX_TOTAL_PAGES_SPIADDR, 4);	//Store total pages
             cfirx_buff.PutBytes(System.BitConverter.GetBytes(File_version), CFIRX_FILE_VERSION_SPIADDR, 4);			// Store the file version indicator
             UInt32 checksum = 0;
-            for (uint i = (uint)CFIRX_END_ADDR_SPIADDR; i <= end_addr; i++)
+            for (uint i = CFIRX_END_ADDR_SPIADDR; i <= end_addr; i++)
             {
-                checksum += (uint)cfirx_buff.app[i];
+                checksum += cfirx_buff.app[i];
             }
             temp_arr = System.BitConverter.GetBytes(checksum);
             cfirx_buff.PutBytes(temp_arr, CFIRX_START_SPIADDR, 4);
@@ -468,9 +468,9 @@ namespace IxdeNex
                 throw new ArgumentException("Error: Checksum doesn't match. Corrupted CFIRX file!");
             }
 
-            for (uint i = (uint)(CFIRX_END_ADDR_SPIADDR); i <= end_addr; i++)
+            for (uint i = CFIRX_END_ADDR_SPIADDR; i <= end_addr; i++)
             {
-                checksum += (uint)cfirx_buff.app[i];
+                checksum += cfirx_buff.app[i];
             }
 
             if (original_checksum != checksum)
