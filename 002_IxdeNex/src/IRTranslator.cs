@@ -98,7 +98,7 @@ namespace IxdeNex
                     data = data.Remove(0, 4);
 
                     status = Byte.Parse(temp.Substring(0, 2), System.Globalization.NumberStyles.HexNumber);
-                    duration = (int)(Byte.Parse(temp.Substring(2, 2), System.Globalization.NumberStyles.HexNumber));
+                    duration = Byte.Parse(temp.Substring(2, 2), System.Globalization.NumberStyles.HexNumber);
 
                     // Consecutive pairs of one level are merged, so 01FF 0110 becomes one on burst
                     // of 0x10F ticks.
