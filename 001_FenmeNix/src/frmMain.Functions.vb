@@ -7,11 +7,6 @@ Imports System.Threading
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-#Region "Form Designer Items"
-
-#End Region
-
-
     Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         AddHandler AppDomain.CurrentDomain.UnhandledException, AddressOf MYExceptionHandler
         AddHandler Application.ThreadException, AddressOf MYThreadHandler
