@@ -151,11 +151,9 @@ Public Class UDPComms
                 ' DataReceivedRaw.
                 If Data.Length > 1 AndAlso Data(1) <> &HFF Then
                     Dim Readable As String = ""
-                    Dim ascii As String = ""
                     Dim hex As String = ""
                     If Data.Length > 1 Then
                         GenerateReadable(Data, Readable, hex)
-                        ascii = System.Text.Encoding.Unicode.GetString(Data)
                         RaiseEvent DataReceivedRaw(Sender.Address.ToString, Sender.Port, Readable)
                         ' Frame layout: 242, device ID byte, then 243, 244 and 245 markers.
                         ' IndexOf finds the first occurrence of each marker.
@@ -247,7 +245,7 @@ Public Class UDPComms
         Dim asciiChar As Integer = 0
         readable = ""
         For Each _byte As Byte In bytes
-            If Integer.Parse(_byte) >= 33 And Integer.Parse(_byte) < 127 Then
+            If _byte >= 33 And _byte < 127 Then
                 readable += ascii.Chars(asciiChar)
             Else
                 readable += "\x" & Hex(_byte).PadLeft(2, "0")
@@ -262,8 +260,8 @@ Public Class UDPComms
         Dim asciiChar As Integer = 0
         Dim readable As String = ""
         For Each _byte As Byte In bytes
-            If Integer.Parse(_byte) >= 33 And Integer.Parse(_byte) < 127 Then
-                readable += CStr(ascii.Chars(asciiChar))
+            If _byte >= 33 And _byte < 127 Then
+                readable += ascii.Chars(asciiChar)
             Else
                 readable += "\x" & Hex(_byte).PadLeft(2, "0")
             End If
