@@ -87,7 +87,7 @@ Public Class frmCCF
                                 Dim NewIR As IxdeNex.IRFunction = IxdeNex.IRAnalyzer.ProcessIR(LastIRString)
                                 ' A Nothing result or an exception marks the capture as failed,
                                 ' and CurrentFunction keeps the previous code.
-                                If NewIR Is Nothing = True Then
+                                If NewIR Is Nothing Then
                                     functionError = True
                                 Else
                                     functionError = False

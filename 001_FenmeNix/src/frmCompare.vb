@@ -29,11 +29,11 @@ Public Class frmCompare
             cboFunctionRight.Items.Add(a.FunctionID)
         Next
         ' Setting SelectedItem raises SelectedIndexChanged, which loads that side and compares.
-        If IRLeft Is Nothing = False Then
+        If IRLeft IsNot Nothing Then
             cboFunctionLeft.SelectedItem = IRLeft.FunctionID
         End If
 
-        If IRRight Is Nothing = False Then
+        If IRRight IsNot Nothing Then
             cboFunctionRight.SelectedItem = IRRight.FunctionID
         End If
     End Sub
