@@ -32,20 +32,22 @@ Module CommonCode
     Public Sub WriteToLog(msg As String, Optional Append As Boolean = True)
         ' Passing Append = False only starts a fresh log once log.txt reaches 3 MB. A smaller
         ' existing log is still appended to.
-        If System.IO.File.Exists(System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location) & "\log.txt") And Not Append Then
-            Dim i As New System.IO.FileInfo(System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location) & "\log.txt")
+        Dim logFolder As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location)
+        Dim logFile As String = logFolder & "\log.txt"
+        If System.IO.File.Exists(logFile) And Not Append Then
+            Dim i As New System.IO.FileInfo(logFile)
             If (i.Length < 3 * 1024 * 1024) Then
                 Append = True
             Else
                 ' The copy, beside the log, is named from day, month, year and the two-digit hour
                 ' and minute. True overwrites an earlier copy with the same name.
-                IO.File.Copy(System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location) & "\log.txt", System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location) & "\log_" & Now.Day & "-" & Now.Month & "-" & Now.Year & "_" & Now.ToString("HHmm") & ".txt", True)
+                IO.File.Copy(logFile, logFolder & "\log_" & Now.Day & "-" & Now.Month & "-" & Now.Year & "_" & Now.ToString("HHmm") & ".txt", True)
             End If
         End If
 
         ' The log sits beside the executing assembly. StreamWriter creates it if absent and
         ' truncates it when Append is still False.
-        Dim writer As New System.IO.StreamWriter(System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location) & "\log.txt", Append)
+        Dim writer As New System.IO.StreamWriter(logFile, Append)
 
         writer.WriteLine("[" & Now & "] " & msg)
         writer.Close()
